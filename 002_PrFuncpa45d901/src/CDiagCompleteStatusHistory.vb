@@ -13,8 +13,8 @@ Public Class CDiagCompleteStatusHistory
 
     End Sub
 
-    Public Sub New(ByVal a_args() As IKS.DTM.PrivateFunctions.IFunctionArgument, _
-                   ByVal a_env As IKS.DTM.PrivateFunctions.IAppEnvironment)
+    Public Sub New(ByVal a_args() As MIDETRA.DTM.PrivateFunctions.IFunctionArgument, _
+                   ByVal a_env As MIDETRA.DTM.PrivateFunctions.IAppEnvironment)
 
         MyBase.New(a_args, a_env)
 
@@ -116,8 +116,8 @@ Public Class CDiagCompleteStatusHistory
         End Try
     End Sub
 
-    Private Sub PrivateInit(ByVal a_args() As IKS.DTM.PrivateFunctions.IFunctionArgument, _
-                            ByVal a_env As IKS.DTM.PrivateFunctions.IAppEnvironment)
+    Private Sub PrivateInit(ByVal a_args() As MIDETRA.DTM.PrivateFunctions.IFunctionArgument, _
+                            ByVal a_env As MIDETRA.DTM.PrivateFunctions.IAppEnvironment)
         Dim cs As C1.Win.C1FlexGrid.CellStyle
 
         'control background color
@@ -159,7 +159,7 @@ Public Class CDiagCompleteStatusHistory
     End Sub
 
     Private Sub InitDiagnosisFlexGrid(ByVal a_fg As C1.Win.C1FlexGrid.C1FlexGrid, ByVal a_TableName As String, _
-                                      ByRef a_Diag() As T_BitInfo, ByVal a_env As IKS.DTM.PrivateFunctions.IAppEnvironment)
+                                      ByRef a_Diag() As T_BitInfo, ByVal a_env As MIDETRA.DTM.PrivateFunctions.IAppEnvironment)
         Dim ValueList As String
         Dim ValueListArray(,) As String
         Dim LineCount As Integer
@@ -303,7 +303,7 @@ Public Class CDiagCompleteStatusHistory
 #End Region
 
 #Region "Open/Close Connection"
-    Private Function OpenConnection(ByVal a_type As IKS.DTM.PrivateFunctions.TValidateType) As Boolean
+    Private Function OpenConnection(ByVal a_type As MIDETRA.DTM.PrivateFunctions.TValidateType) As Boolean
         ' Returning False while a connection is open makes a second click during a transaction do
         ' nothing.
         If (m_IsConnectionOpened) Then Return False
@@ -327,7 +327,7 @@ Public Class CDiagCompleteStatusHistory
 #Region "DiagnosisInfo reading"
 
     Private Sub Read_CompleteStatus_History()
-        Dim ar(NO_OF_STATUS_GROUPS - 1) As IKS.DTM.PrivateFunctions.IFunctionArgument
+        Dim ar(NO_OF_STATUS_GROUPS - 1) As MIDETRA.DTM.PrivateFunctions.IFunctionArgument
 
         For i As Integer = C_DiagStdHistory To C_DiagStdHistory + NO_OF_STATUS_GROUPS - 1
             ar(i - C_DiagStdHistory) = Me.FunctionArguments(i)
@@ -340,7 +340,7 @@ Public Class CDiagCompleteStatusHistory
 
     Private Sub Reset_CompleteStatus_History()
         Dim Mask As String
-        Dim ar(NO_OF_STATUS_GROUPS - 1) As IKS.DTM.PrivateFunctions.IFunctionArgument
+        Dim ar(NO_OF_STATUS_GROUPS - 1) As MIDETRA.DTM.PrivateFunctions.IFunctionArgument
         ' With this False, SetButtonState enables Reset Marked only if m_ExtBitForResetExists is
         ' set.
         m_StdBitForResetExists = False
@@ -365,7 +365,7 @@ Public Class CDiagCompleteStatusHistory
 
     Private Sub btnUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdate.Click
 
-        If Me.OpenConnection(IKS.DTM.PrivateFunctions.TValidateType.COMMANDMODE) Then
+        If Me.OpenConnection(MIDETRA.DTM.PrivateFunctions.TValidateType.COMMANDMODE) Then
             m_State = eStates.ReadData_InProgress
             SetButtonState(False)
             Me.Read_CompleteStatus_History()
@@ -375,7 +375,7 @@ Public Class CDiagCompleteStatusHistory
     End Sub
 
     Private Sub btnResetMarkedFlags_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnResetMarkedFlags.Click
-        If Me.OpenConnection(IKS.DTM.PrivateFunctions.TValidateType.COMMANDMODE) Then
+        If Me.OpenConnection(MIDETRA.DTM.PrivateFunctions.TValidateType.COMMANDMODE) Then
 
             m_ResetAllBits = False
 
@@ -392,7 +392,7 @@ Public Class CDiagCompleteStatusHistory
 
     Private Sub btnResetAllFlags_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnResetAllFlags.Click
 
-        If Me.OpenConnection(IKS.DTM.PrivateFunctions.TValidateType.COMMANDMODE) Then
+        If Me.OpenConnection(MIDETRA.DTM.PrivateFunctions.TValidateType.COMMANDMODE) Then
 
             m_ResetAllBits = True
 
@@ -459,7 +459,7 @@ Public Class CDiagCompleteStatusHistory
         End Select
     End Sub
 
-    Private Sub OperationWithDevice_Error(ByVal a_args As IKS.DTM.PrivateFunctions.ICommunicationItemEventArgs) Handles MyBase.CommTransactionsFinishedWithError
+    Private Sub OperationWithDevice_Error(ByVal a_args As MIDETRA.DTM.PrivateFunctions.ICommunicationItemEventArgs) Handles MyBase.CommTransactionsFinishedWithError
         ' An error arriving while idle is ignored. Otherwise the connection is closed and the
         ' panel returns to idle.
         If (m_State <> eStates.NoAction) Then

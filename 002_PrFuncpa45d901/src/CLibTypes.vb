@@ -81,12 +81,14 @@ Friend Class CLibTypes
     End Enum
 
     ''' <summary>
-    ''' Values are single bytes, from 0 to &amp;H80.
+    ''' Values are single bytes, from 0 to &amp;H82.
     ''' </summary>
     Friend Enum e_IdentNumSelector
         ProfileSpecific = &H0
         ManufacturerSpecific = &H1
         Auto_Mode = &H7F
         IFC090_Mode = &H80
+        Water_Mode = &H81
+        OIML_Mode = &H82
     End Enum
 End Class

@@ -1,6 +1,6 @@
 Option Explicit On
 
-Imports IKS.DTM.PrivateFunctions
+Imports MIDETRA.DTM.PrivateFunctions
 Imports System
 Imports System.Windows.Forms
 Imports System.Globalization
@@ -195,7 +195,7 @@ Public Class CFunctionCalls
         If lc_connectDefault Then
             lc_unit = a_args(lc_index - 1).IntValue
         Else
-            lc_unit = eUnit.PerCent
+            lc_unit = UNITS.Percent
             lc_PV2 = 100
             lc_PV1 = 0
         End If
@@ -429,7 +429,7 @@ Public Class CFunctionCalls
     Public Shared Function GetDefault_OutScale_AI(ByVal a_args() As IFunctionArgument, ByVal a_env As IAppEnvironment) As String
         ' For percent, 0 in arg 0 gives the low end "0.0" and any other value gives "100.0". For
         ' other units the defaults come from arg 7 and arg 6.
-        If a_args(4).IntValue = eUnit.PerCent Then
+        If a_args(4).IntValue = UNITS.Percent Then
             If a_args(0).IntValue = 0 Then
                 Return "0.0"
             Else
@@ -652,7 +652,7 @@ ErrorHandle:
             lc_toConvert = 25
         End If
 
-        If a_args(1).IntValue = eUnit.kuGSA_inch Then     'toConvert = MM
+        If a_args(1).IntValue = UNITS.Length.inch Then     'toConvert = MM
             a_args(0).DoubleValue = a_args(0).DoubleValue * lc_toConvert
         Else
             a_args(0).DoubleValue = a_args(0).DoubleValue / lc_toConvert
@@ -858,7 +858,7 @@ end_label:
     End Function
 
     Public Shared Function ViewGDC_LongStatus(ByVal a_args() As IFunctionArgument, ByVal a_env As IAppEnvironment) As IExternGUIControl
-        Dim l_DiagLongGDC As CDiagLongStatusGDC = New CDiagLongStatusGDC(a_args, a_env)
+        Dim l_DiagLongGDC As CDiagCompleteStatus = New CDiagCompleteStatus(a_args, a_env)
         Return l_DiagLongGDC
     End Function
 
@@ -888,7 +888,7 @@ end_label:
     End Function
 
     Public Shared Function ViewAlarms(ByVal a_args() As IFunctionArgument, ByVal a_env As IAppEnvironment) As IExternGUIControl
-        Dim lcAlarms As CAlarms = New CAlarms(a_args, a_env)
+        Dim lcAlarms As CAlarmStatus = New CAlarmStatus(a_args, a_env)
         Return lcAlarms
     End Function
 

@@ -1,0 +1,12 @@
+Partial Class CIdentAndMaintenance
+
+    Private components As System.ComponentModel.IContainer
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        components = New System.ComponentModel.Container()
+        Me.Name = "CIdentAndMaintenance"
+        Me.Size = New System.Drawing.Size(696, 760)
+    End Sub
+
+End Class
