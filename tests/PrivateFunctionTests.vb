@@ -99,8 +99,8 @@ Public Class PrivateFunctionTests
         Assert.Equal("128", a(2).Value)
         Assert.Equal("0", a(4).Value)
         Assert.True(a(3).TreeItemFlags.HasFlag(TTreeItemFlags.TriggerGroupUpdate))
-        Assert.Contains("msg_ChangingIdentNum", Messages(env))
-        Assert.Contains("msg_StatusModeToClassic", Messages(env))
+        Assert.Contains("[Warning] Changing the ident number selector", Messages(env))
+        Assert.Contains("The status mode is set to classic.", Messages(env))
 
         ' Auto mode keeps the ident number, warns about nothing and clears the trigger.
         env = FrameCalls.Env()
@@ -118,7 +118,7 @@ Public Class PrivateFunctionTests
 
         Dim env = FrameCalls.Env("", TCurrentAction.CA_WRITE)
         Assert.Equal(True, CallFunction("PostRead_AccessRight", Args("State|128", "Flag|1", "Pwd|secret"), env))
-        Assert.Contains("msg_WritingIsImpossible", Messages(env))
+        Assert.Contains("[Parameter protection] The parameters are locked", Messages(env))
 
         Dim a = Args("State|16", "Flag|1", "Pwd|secret")
         CallFunction("PostRead_AccessRight", a, FrameCalls.Env())
@@ -141,7 +141,7 @@ Public Class PrivateFunctionTests
 
         Dim env = FrameCalls.Env()
         Assert.Equal(False, CallFunction("PreEdit_CyclicSlot", Args("Ident|128", "Code|4", "S1|1", "S2|1", "S3|1", "S4|0", "S5|0"), env))
-        Assert.Contains("msg_Only_3_SlotsAllowed", Messages(env))
+        Assert.Contains("[Limit exceeded] At most three cyclic slots", Messages(env))
         Assert.Equal(True, CallFunction("PreEdit_CyclicSlot", Args("Ident|128", "Code|1", "S1|1", "S2|1", "S3|1", "S4|0", "S5|0")))
         Assert.Equal(True, CallFunction("PreEdit_CyclicSlot", Args("Ident|0", "Code|4", "S1|1", "S2|1", "S3|1", "S4|0", "S5|0")))
     End Sub

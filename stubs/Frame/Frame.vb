@@ -37,7 +37,7 @@ Public Module Frame
 
     ''' <summary>The folder that holds the private functions' assembly and its XMLData.</summary>
     Public Function AppPath() As String
-        Return Path.GetDirectoryName(Assembly.Load(PRIVATE_FUNCTIONS_ASSEMBLY).Location)
+        Return Path.GetDirectoryName(New Uri(Assembly.Load(PRIVATE_FUNCTIONS_ASSEMBLY).CodeBase).LocalPath)
     End Function
 
     ''' <summary>Finds the public shared function of that name with the framework's signature, in any class of part 002.</summary>
@@ -77,12 +77,17 @@ Public Module Frame
         Return 0
     End Function
 
-    Private Sub RunDtm()
+    ''' <summary>Creates a class of the DTM by its ProgId, as COM does.</summary>
+    Public Function CreateComObject(ByVal a_progId As String) As Object
         Assembly.Load(DTM_ASSEMBLY)
-        Dim dtm As Object = CreateObject(DTM_ASSEMBLY & ".CDtmMain")
+        Return CreateObject(a_progId)
+    End Function
+
+    Private Sub RunDtm()
+        Dim dtm As Object = CreateComObject(DTM_ASSEMBLY & ".CDtmMain")
         dtm.RTContext = New CFrameEnvironment(AppPath(), "en", TCurrentAction.CA_READ, Console.In, Nothing)
         dtm.AboutDialog()
-        Dim gui As Object = CreateObject(DTM_ASSEMBLY & ".CDtmGUIControl")
+        Dim gui As Object = CreateComObject(DTM_ASSEMBLY & ".CDtmGUIControl")
         Console.WriteLine("AssemblyName: " & gui.AssemblyName)
         Dim window As New Form With {.Text = DTM_ASSEMBLY, .ClientSize = CType(gui, Control).Size}
         window.Controls.Add(CType(gui, Control))
