@@ -1,5 +1,4 @@
 ''' <summary>Part 001 as the frame stand-in creates and registers it (D1-D3).</summary>
-<Collection("WinForms")>
 Public Class DtmTests
 
     <Fact>

@@ -1,5 +1,8 @@
 Imports System.IO
 
+' The views and the device stand-in are shared by the whole program, as in the frame: one test at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>Calls part 002's functions as the frame stand-in does, on arguments written like call file lines.</summary>
 Public Module FrameCalls
 

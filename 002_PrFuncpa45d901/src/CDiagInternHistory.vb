@@ -482,7 +482,7 @@ Public Class CDiagInternHistory
                     Case eStates.ReadData_InProgress
                         Call ReadDiagnosisHistory()
                     Case eStates.WriteData_InProgress
-                        Call ResetDiagnosisHistory()
+                        Call WritePassword()
                 End Select
                 ' do not release the lock -> it's again necessary in the next step
 

@@ -679,7 +679,7 @@ Public Class CDiagnosisHistory
                     Case eStates.ReadData_InProgress
                         Me.ReadDiagnosisHistory()
                     Case eStates.WriteData_InProgress
-                        Me.ResetDiagnosisHistory()
+                        Me.WritePassword()
                 End Select
 
             Case eCommTransAction.ReadDiagnosis

@@ -50,12 +50,16 @@ Public Module Frame
         Throw New MissingMethodException(PRIVATE_FUNCTIONS_ASSEMBLY, a_name)
     End Function
 
-    ''' <summary>Shows a view in a window until the user closes it; closing calls the view's Close.</summary>
+    ''' <summary>
+    ''' A window that shows a view; once shown, the frame has updated the view's data, as the
+    ''' framework tells it. Closing the window calls the view's Close.
+    ''' </summary>
     Public Function ViewWindow(ByVal a_view As IExternGUIControl) As Form
-        Dim control As Control = CType(a_view, Control)
+        Dim control As JALDETO.GUI.CJaldetoAuxPrivateGUIComm = CType(a_view, JALDETO.GUI.CJaldetoAuxPrivateGUIComm)
         Dim window As New Form With {.Text = control.Name, .ClientSize = control.Size}
         control.Dock = DockStyle.Fill
         window.Controls.Add(control)
+        AddHandler window.Shown, Sub() control.RaiseUpdateDataEvent()
         AddHandler window.FormClosing, Sub() a_view.Close()
         Return window
     End Function

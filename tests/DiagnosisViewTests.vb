@@ -1,0 +1,61 @@
+Imports C1.Win.C1FlexGrid
+
+''' <summary>The diagnosis views (V3, V6, V9, V10, V12), opened from the frame on a device stand-in.</summary>
+Public Class DiagnosisViewTests
+
+    Private Shared Function DiagnosisArgs(ByVal a_identItem As String) As IFunctionArgument()
+        Return Args("DiagStdTable|DIAG_STD", "DiagStd|||DIAGNOSIS", "DiagStdMask|FFFFFFFF", "DiagExtTable|DIAG_EXT", "DiagExt|||DIAGNOSIS_EXT",
+                    "DiagExtMask|FFFFFFFFFFFF", "IdentNumberActive|||" & a_identItem, "CondensedStatusMode|||COND_STATUS", "DiagStdCondensedTable|DIAG_STD_CONDENSED")
+    End Function
+
+    <Fact>
+    Public Sub V3_Diagnosis_ReadsTheModeThenTheFlags_ActiveFirst_AndUpdatesCyclically()
+        Connect("IDENT=1", "COND_STATUS=0", "DIAGNOSIS=21000000", "DIAGNOSIS_EXT=000200000000")
+        Dim view = Open("ViewDiagnosis", DiagnosisArgs("IDENT"), Env())
+        Dim std = Find(Of C1FlexGrid)(view, "FG_Std")
+        Dim ext = Find(Of C1FlexGrid)(view, "FG_Ext")
+        Pump(Function() Column(std, 1)(1) = "True")
+        Assert.Equal({"Hardware failure electronics", "Measurement failure", "Hardware failure mechanics"}, Column(std, 0).Take(3).ToArray())
+        Assert.Equal({"True", "True", "False"}, Column(std, 1).Take(3).ToArray())
+        Assert.Equal("Flow over range", Column(ext, 0)(0))
+
+        Dim cyclic = Find(Of CheckBox)(view, "cbxCyclicUpdate")
+        cyclic.Checked = True
+        Device.CDevice.Connected.Write("DIAGNOSIS", "00200000")
+        Pump(Function() Column(std, 0)(0) = "Maintenance required")
+        cyclic.Checked = False
+        Idle()
+        Device.CDevice.Connected.Write("DIAGNOSIS", "01000000")
+        Idle()
+        Assert.Equal("Maintenance required", Column(std, 0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub V3_Diagnosis_CondensedModeTakesTheCondensedTable()
+        Connect("IDENT=1", "COND_STATUS=1", "DIAGNOSIS=02000000", "DIAGNOSIS_EXT=000000000000")
+        Dim view = Open("ViewDiagnosis", DiagnosisArgs("IDENT"), Env())
+        Dim std = Find(Of C1FlexGrid)(view, "FG_Std")
+        Pump(Function() Column(std, 0).Length = 3 AndAlso Column(std, 0)(0) = "Maintenance demanded")
+    End Sub
+
+    <Fact>
+    Public Sub V3_Diagnosis_ReadErrorStopsTheCyclicUpdate()
+        Connect("COND_STATUS=0", "DIAGNOSIS=21000000", "DIAGNOSIS_EXT=000200000000")
+        Dim view = Open("ViewDiagnosis", DiagnosisArgs("NOT_HELD"), Env())
+        Dim cyclic = Find(Of CheckBox)(view, "cbxCyclicUpdate")
+        cyclic.Checked = True
+        Pump(Function() Not cyclic.Checked)
+        Assert.False(Device.CDevice.Connected.IsOpen)
+    End Sub
+
+    <Fact>
+    Public Sub V6_DisplayMessages_OneRowPerSetBitInTheirOrder()
+        Connect("ERR=3", "APP=0", "UNC=4", "CHK=0", "INFO=1")
+        Dim view = Open("ViewDisplayMessages", Args("T|DISP_ERRORS", "V|||ERR", "T|DISP_APPLICATION", "V|||APP", "T|DISP_UNCERTAIN", "V|||UNC",
+                                                   "T|DISP_CHECKS", "V|||CHK", "T|DISP_INFORMATION", "V|||INFO"), Env())
+        Dim grid = Find(Of C1FlexGrid)(view, "FG_Table")
+        Pump(Function() Column(grid, 0)(0) = "F Electronics error")
+        Assert.Equal({"F Electronics error", "F Field coil", "S Flow over range", "I Display", ""}, Column(grid, 0).Take(5).ToArray())
+    End Sub
+
+End Class

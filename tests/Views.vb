@@ -1,0 +1,64 @@
+Imports System.IO
+
+''' <summary>Opens part 002's views as the frame does, on a device stand-in, and works them as a user would.</summary>
+Public Module Views
+
+    ''' <summary>Connects a device stand-in that holds the given item=value lines; gives its file.</summary>
+    Public Function Connect(ByVal ParamArray a_items() As String) As String
+        Dim path As String = IO.Path.GetTempFileName()
+        File.WriteAllLines(path, a_items)
+        Device.CDevice.Connected = New Device.CDevice(path)
+        Return path
+    End Function
+
+    ''' <summary>What the device file holds for an item.</summary>
+    Public Function DeviceValue(ByVal a_path As String, ByVal a_item As String) As String
+        Return File.ReadAllLines(a_path).First(Function(l) l.StartsWith(a_item & "=")).Substring(a_item.Length + 1)
+    End Function
+
+    ''' <summary>Calls the view function by name and shows the view in the frame's window.</summary>
+    Public Function Open(ByVal a_function As String, ByVal a_args() As IFunctionArgument, ByVal a_env As Frame.CFrameEnvironment) As Control
+        Dim view = CType(CallFunction(a_function, a_args, a_env), IExternGUIControl)
+        Frame.Frame.ViewWindow(view).Show()
+        Return CType(view, Control)
+    End Function
+
+    ''' <summary>Lets the message loop run until a_done holds (fails after a few seconds).</summary>
+    Public Sub Pump(ByVal a_done As Func(Of Boolean))
+        Dim until As Date = Date.Now.AddSeconds(5)
+        Do Until a_done() OrElse Date.Now > until
+            Application.DoEvents()
+            Threading.Thread.Sleep(2)
+        Loop
+        Assert.True(a_done(), "the view did not get there")
+    End Sub
+
+    ''' <summary>Lets the message loop run for a while, for what must not happen.</summary>
+    Public Sub Idle(Optional ByVal a_ms As Integer = 150)
+        Dim until As Date = Date.Now.AddMilliseconds(a_ms)
+        Do Until Date.Now > until
+            Application.DoEvents()
+            Threading.Thread.Sleep(2)
+        Loop
+    End Sub
+
+    Public Function Find(Of T As Control)(ByVal a_view As Control, ByVal a_name As String) As T
+        Return CType(a_view.Controls.Find(a_name, True).Single(), T)
+    End Function
+
+    ''' <summary>Column a_col of the grid's rows below the caption row.</summary>
+    Public Function Column(ByVal a_grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal a_col As Integer) As String()
+        Return Enumerable.Range(1, a_grid.Rows.Count - 1).Select(Function(r) Convert.ToString(a_grid(r, a_col))).ToArray()
+    End Function
+
+    ''' <summary>The user ticks or clears a check box cell of the grid.</summary>
+    Public Sub Tick(ByVal a_grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal a_row As Integer, ByVal a_col As Integer, ByVal a_value As Boolean)
+        Dim view = CType(a_grid.Controls(0), DataGridView)
+        view.CurrentCell = view.Rows(a_row - 1).Cells(a_col)
+        view.BeginEdit(False)
+        CType(view.CurrentCell, IDataGridViewEditingCell).EditingCellFormattedValue = a_value
+        view.NotifyCurrentCellDirty(True)
+        view.EndEdit()
+    End Sub
+
+End Module
