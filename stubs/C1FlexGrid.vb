@@ -1,7 +1,7 @@
 ' Stand-in for the grid control (C1.Win.C1FlexGrid) over System.Windows.Forms.DataGridView.
 ' Row 0 is the caption row; ColumnInfo sets the columns (count, widths, captions, AllowEditing,
-' Boolean check box columns); styles apply to their cells; AfterEdit and ValidateEdit come around
-' a user's edit.
+' Boolean check box columns); styles apply to their cells; a click on an editable check box cell
+' is the user's edit, which ValidateEdit may cancel and AfterEdit follows.
 
 Imports System.ComponentModel
 Imports System.Text.RegularExpressions
@@ -162,9 +162,7 @@ Namespace C1.Win.C1FlexGrid
             Cols = New ColumnCollection(m_View)
             Styles = New CellStyleCollection
             Controls.Add(m_View)
-            AddHandler m_View.CurrentCellDirtyStateChanged, AddressOf View_CurrentCellDirtyStateChanged
-            AddHandler m_View.CellValidating, AddressOf View_CellValidating
-            AddHandler m_View.CellEndEdit, AddressOf View_CellEndEdit
+            AddHandler m_View.CellClick, AddressOf View_CellClick
         End Sub
 
         Public ReadOnly Property Rows() As RowCollection
@@ -175,14 +173,7 @@ Namespace C1.Win.C1FlexGrid
         Public Property HighLight() As HighLightEnum
         Public Property BorderStyle() As Util.BaseControls.BorderStyleEnum
 
-        Public Property AllowEditing() As Boolean
-            Get
-                Return Not m_View.ReadOnly
-            End Get
-            Set(ByVal a_value As Boolean)
-                m_View.ReadOnly = Not a_value
-            End Set
-        End Property
+        Public Property AllowEditing() As Boolean = True
 
         Public Property ExtendLastCol() As Boolean
             Get
@@ -235,7 +226,9 @@ Namespace C1.Win.C1FlexGrid
                     If width.Success Then column.Width = CInt(width.Groups(1).Value)
                     Dim caption As Match = Regex.Match(text, "Caption:""(.*?)""")
                     If caption.Success Then column.HeaderText = caption.Groups(1).Value
-                    column.ReadOnly = text.Contains("AllowEditing:False")
+                    ' The cells change only through a user's edit (View_CellClick); Tag: the column allows editing.
+                    column.ReadOnly = True
+                    column.Tag = Not text.Contains("AllowEditing:False")
                     m_View.Columns.Add(column)
                 Next
                 SetLastColumnFill()
@@ -304,30 +297,13 @@ Namespace C1.Win.C1FlexGrid
             End If
         End Sub
 
-        ' A check box edit is validated and committed at once; a text edit when the cell is left.
-        Private Sub View_CurrentCellDirtyStateChanged(ByVal sender As Object, ByVal e As EventArgs)
-            Dim cell As DataGridViewCell = m_View.CurrentCell
-            If Not m_View.IsCurrentCellDirty OrElse Not IsBooleanColumn(cell.ColumnIndex) Then Return
-            Dim args As New ValidateEditEventArgs(cell.RowIndex + 1, cell.ColumnIndex)
-            RaiseEvent ValidateEdit(Me, args)
-            If args.Cancel Then
-                m_View.CancelEdit()
-                m_View.RefreshEdit()
-                Return
-            End If
-            m_View.CommitEdit(DataGridViewDataErrorContexts.Commit)
-            RaiseEvent AfterEdit(Me, New RowColEventArgs(cell.RowIndex + 1, cell.ColumnIndex))
-        End Sub
-
-        Private Sub View_CellValidating(ByVal sender As Object, ByVal e As DataGridViewCellValidatingEventArgs)
-            If Not m_View.IsCurrentCellDirty OrElse IsBooleanColumn(e.ColumnIndex) Then Return
+        Private Sub View_CellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
+            If e.RowIndex < 0 OrElse Not AllowEditing OrElse Not IsBooleanColumn(e.ColumnIndex) OrElse Not CBool(m_View.Columns(e.ColumnIndex).Tag) Then Return
             Dim args As New ValidateEditEventArgs(e.RowIndex + 1, e.ColumnIndex)
             RaiseEvent ValidateEdit(Me, args)
-            If args.Cancel Then m_View.CancelEdit()
-        End Sub
-
-        Private Sub View_CellEndEdit(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
-            If IsBooleanColumn(e.ColumnIndex) Then Return
+            If args.Cancel Then Return
+            Dim cell As DataGridViewCell = m_View.Rows(e.RowIndex).Cells(e.ColumnIndex)
+            cell.Value = Not CBool(cell.Value)
             RaiseEvent AfterEdit(Me, New RowColEventArgs(e.RowIndex + 1, e.ColumnIndex))
         End Sub
 

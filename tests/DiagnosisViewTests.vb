@@ -58,4 +58,59 @@ Public Class DiagnosisViewTests
         Assert.Equal({"F Electronics error", "F Field coil", "S Flow over range", "I Display", ""}, Column(grid, 0).Take(5).ToArray())
     End Sub
 
+    <Fact>
+    Public Sub V9_InternalDiagnosis_ReadsOnOpen()
+        Connect("INT_STD=44000000", "INT_EXT=0001")
+        Dim view = Open("ViewInternalDiagnosis", Args("T|DIAG_INTERN_STD", "V|||INT_STD", "T|DIAG_INTERN_EXT", "V|||INT_EXT"), Env())
+        Dim std = Find(Of C1FlexGrid)(view, "FG_Std")
+        Pump(Function() Column(std, 1)(1) = "True")
+        Assert.Equal({"EEPROM", "Watchdog reset", "A/D converter"}, Column(std, 0))
+        Assert.Equal({"Timer", "Stack check"}, Column(Find(Of C1FlexGrid)(view, "FG_Ext"), 0))
+    End Sub
+
+    Private Shared Function CompleteStatusArgs() As IFunctionArgument()
+        Return Args({"T|COMPLETE_STATUS"}.Concat(Enumerable.Range(0, 22).Select(Function(g) "G" & g & "|||GROUP" & g)).ToArray())
+    End Function
+
+    Private Shared Function CompleteStatusDevice(ByVal a_group1 As String) As String()
+        Return Enumerable.Range(0, 22).Select(Function(g) "GROUP" & g & "=" & If(g = 1, a_group1, If(g = 21, "04", "00"))).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub V10_CompleteStatus_FlagsByGroup_BothFunctions()
+        For Each name As String In {"ViewCompleteStatus", "ViewGDC_LongStatus"}
+            Connect(CompleteStatusDevice("08"))
+            Dim view = Open(name, CompleteStatusArgs(), Env())
+            Dim grid = Find(Of C1FlexGrid)(view, "FG_Complete")
+            Pump(Function() Column(grid, 1)(1) = "True")
+            Assert.Equal({"Flow over range", "Simulation active", "Electronics", "Field coil", "Empty pipe"}, Column(grid, 0))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub V10_CompleteStatus_CyclicUpdate()
+        Connect(CompleteStatusDevice("00"))
+        Dim view = Open("ViewCompleteStatus", CompleteStatusArgs(), Env())
+        Dim grid = Find(Of C1FlexGrid)(view, "FG_Complete")
+        Pump(Function() Column(grid, 0)(0) = "Simulation active")
+        Find(Of CheckBox)(view, "cbxCyclicUpdate").Checked = True
+        Device.CDevice.Connected.Write("GROUP1", "01")
+        Pump(Function() Column(grid, 0)(0) = "Empty pipe")
+    End Sub
+
+    <Fact>
+    Public Sub V12_AlarmStatus_ShowsTheParameterUpdateBit_BothFunctions()
+        For Each name As String In {"ViewAlarmStatus", "ViewAlarms"}
+            Connect("ALARM_SUM=32768")
+            Dim view = Open(name, Args("FB|AI 1", "AlarmSum|0||ALARM_SUM"), Env())
+            Dim grid = Find(Of C1FlexGrid)(view, "FG_AlarmSum")
+            Pump(Function() Convert.ToString(grid(1, 1)) = "True")
+            Assert.Equal("Parameter update", grid(1, 0))
+            Assert.Contains("(AI 1)", Find(Of Label)(view, "lblHeader").Text)
+        Next
+        Connect("ALARM_SUM=1")
+        Dim cleared = Find(Of C1FlexGrid)(Open("ViewAlarms", Args("FB|AI 1", "AlarmSum|32768||ALARM_SUM"), Env()), "FG_AlarmSum")
+        Pump(Function() Convert.ToString(cleared(1, 1)) = "False")
+    End Sub
+
 End Class

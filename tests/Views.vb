@@ -51,14 +51,10 @@ Public Module Views
         Return Enumerable.Range(1, a_grid.Rows.Count - 1).Select(Function(r) Convert.ToString(a_grid(r, a_col))).ToArray()
     End Function
 
-    ''' <summary>The user ticks or clears a check box cell of the grid.</summary>
-    Public Sub Tick(ByVal a_grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal a_row As Integer, ByVal a_col As Integer, ByVal a_value As Boolean)
+    ''' <summary>The user clicks a cell of the grid.</summary>
+    Public Sub Click(ByVal a_grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal a_row As Integer, ByVal a_col As Integer)
         Dim view = CType(a_grid.Controls(0), DataGridView)
-        view.CurrentCell = view.Rows(a_row - 1).Cells(a_col)
-        view.BeginEdit(False)
-        CType(view.CurrentCell, IDataGridViewEditingCell).EditingCellFormattedValue = a_value
-        view.NotifyCurrentCellDirty(True)
-        view.EndEdit()
+        GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(view, {New DataGridViewCellEventArgs(a_col, a_row - 1)})
     End Sub
 
 End Module

@@ -673,8 +673,9 @@ Public Class CDiagnosisHistory
                 'the store/reset table is changed
                 InitStandardDiagnosisFlexGrid(Me.AppEnvironment)
                 ' Rebuilding the standard table leaves the names empty, and SetLanguage fills them
-                ' again.
+                ' again; UpdateGUI gives each flag its row again, which the reset masks read.
                 Me.SetLanguage(Me.AppEnvironment.Language)
+                Me.UpdateGUI()
                 Select Case m_State
                     Case eStates.ReadData_InProgress
                         Me.ReadDiagnosisHistory()
