@@ -171,6 +171,16 @@ Namespace C1.Win.C1FlexGrid
         Public Property StyleInfo() As String
         Public Property AutoResize() As Boolean
         Public Property HighLight() As HighLightEnum
+            Get
+                Return If(m_View.DefaultCellStyle.SelectionBackColor = m_View.DefaultCellStyle.BackColor, HighLightEnum.Never, HighLightEnum.Always)
+            End Get
+            Set(ByVal a_value As HighLightEnum)
+                If a_value = HighLightEnum.Never Then
+                    m_View.DefaultCellStyle.SelectionBackColor = m_View.DefaultCellStyle.BackColor
+                    m_View.DefaultCellStyle.SelectionForeColor = m_View.DefaultCellStyle.ForeColor
+                End If
+            End Set
+        End Property
         Public Property BorderStyle() As Util.BaseControls.BorderStyleEnum
 
         Public Property AllowEditing() As Boolean = True
