@@ -20,6 +20,7 @@ Public Module Views
     Public Function Open(ByVal a_function As String, ByVal a_args() As IFunctionArgument, ByVal a_env As Frame.CFrameEnvironment) As Control
         Dim view = CType(CallFunction(a_function, a_args, a_env), IExternGUIControl)
         Frame.Frame.ViewWindow(view).Show()
+        Pump(Function() CType(view, Control).Visible)
         Return CType(view, Control)
     End Function
 
