@@ -109,6 +109,8 @@ Namespace JALDETO.GUI.Controls
         Private m_Translator As CJaldetoPrivateGUITranslator
         Private m_IntValue As Integer
         Private m_DblValue As Double
+        Private m_TableName As String
+        Private m_Table As CTurboDataTable
 
         Public Sub New()
             Controls.Add(m_lblValue)
@@ -180,9 +182,14 @@ Namespace JALDETO.GUI.Controls
 
         Private Function TableName(ByVal a_value As Integer) As String
             If AppEnv Is Nothing OrElse Edit = "" Then Return a_value.ToString()
-            Dim ds As New CTurboDataSet
-            ds.readXml(System.IO.Path.Combine(AppEnv.AppPath, "XMLData", "DTMDataModel.xml"))
-            Dim table As CTurboDataTable = ds.getTable(Edit)
+            ' The table is read once, and again only when Edit names another one.
+            If m_TableName <> Edit Then
+                Dim ds As New CTurboDataSet
+                ds.readXml(System.IO.Path.Combine(AppEnv.AppPath, "XMLData", "DTMDataModel.xml"))
+                m_Table = ds.getTable(Edit)
+                m_TableName = Edit
+            End If
+            Dim table As CTurboDataTable = m_Table
             If table Is Nothing Then Return a_value.ToString()
             Dim row As Integer = table.findRowIndex(table.indexOfColumn("Value"), a_value.ToString())
             If row < 0 Then Return a_value.ToString()
