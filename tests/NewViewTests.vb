@@ -10,13 +10,7 @@ Public Class NewViewTests
     Private Shared Function ReadTotalizer(ByVal a_env As Frame.CFrameEnvironment, ByVal a_condensed As Integer, ByRef a_device As String) As Control
         a_device = Connect("IDENT=1", "COND_STATUS=" & a_condensed, "TOT_TOTAL=1234.5", "TOT_QUALITY=128", "TOT_STATUS=0", "TOT_UNIT=1034",
                            "TOT_ACTUAL_MODE=8", "TOT_TARGET_MODE=8")
-        Dim view = Open("DoSimulation_TOT", TotalizerArgs(), a_env)
-        Dim read = Find(Of Button)(view, "btnRead")
-        Pump(Function() read.Enabled)
-        Assert.False(Find(Of Button)(view, "btnWrite").Enabled)
-        read.PerformClick()
-        Pump(Function() Find(Of Button)(view, "btnWrite").Enabled)
-        Return view
+        Return OpenAndRead("DoSimulation_TOT", TotalizerArgs(), a_env)
     End Function
 
     <Fact>

@@ -23,13 +23,7 @@ Public Class ProcessViewTests
     ''' <summary>Opens the simulation and reads it once, as the user does first.</summary>
     Private Shared Function ReadSimulation(ByVal a_env As Frame.CFrameEnvironment, ByVal a_channel As Integer, ByVal a_condensed As Integer, ByRef a_device As String) As Control
         a_device = SimulationDevice(a_channel, a_condensed)
-        Dim view = Open("DoSimulation_AI", SimulationArgs(), a_env)
-        Dim read = Find(Of Button)(view, "btnRead")
-        Pump(Function() read.Enabled)
-        Assert.False(Find(Of Button)(view, "btnWrite").Enabled)
-        read.PerformClick()
-        Pump(Function() Find(Of Button)(view, "btnWrite").Enabled)
-        Return view
+        Return OpenAndRead("DoSimulation_AI", SimulationArgs(), a_env)
     End Function
 
     <Fact>

@@ -24,6 +24,20 @@ Public Module Views
         Return CType(view, Control)
     End Function
 
+    ''' <summary>
+    ''' Opens a simulation view and reads it once, as the user does first: the write buttons wait
+    ''' for that first read.
+    ''' </summary>
+    Public Function OpenAndRead(ByVal a_function As String, ByVal a_args() As IFunctionArgument, ByVal a_env As Frame.CFrameEnvironment) As Control
+        Dim view = Open(a_function, a_args, a_env)
+        Dim read = Find(Of Button)(view, "btnRead")
+        Pump(Function() read.Enabled)
+        Assert.False(Find(Of Button)(view, "btnWrite").Enabled)
+        read.PerformClick()
+        Pump(Function() Find(Of Button)(view, "btnWrite").Enabled)
+        Return view
+    End Function
+
     ''' <summary>Lets the message loop run until a_done holds (fails after a few seconds).</summary>
     Public Sub Pump(ByVal a_done As Func(Of Boolean))
         Dim until As Date = Date.Now.AddSeconds(5)
