@@ -75,12 +75,15 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
+        ''' <summary>The height of the rows, the caption row's too.</summary>
         Public Property DefaultSize() As Integer
             Get
                 Return m_View.RowTemplate.Height
             End Get
             Set(ByVal a_value As Integer)
                 m_View.RowTemplate.Height = a_value
+                m_View.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing
+                m_View.ColumnHeadersHeight = a_value
             End Set
         End Property
     End Class

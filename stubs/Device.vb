@@ -1,6 +1,7 @@
 ' Plain stand-in for the flow converter on the bus: its parameters by communication item, loaded
-' from a text file that the user writes (one item=value a line). A read gives the stored value, a
-' write stores it and saves the file. It is the communication that the views open and close.
+' from a text file that the user writes (one item=value a line). A read gives the file's current
+' value (the file is read again when it has changed), a write stores it and saves the file. It is
+' the communication that the views open and close.
 
 Imports System.IO
 Imports MIDETRA.DTM.PrivateFunctions
@@ -15,10 +16,19 @@ Namespace Device
 
         Private ReadOnly m_Path As String
         Private ReadOnly m_Items As New List(Of KeyValuePair(Of String, String))
+        Private m_Loaded As DateTime
 
         Public Sub New(ByVal a_path As String)
             m_Path = a_path
-            For Each line As String In File.ReadAllLines(a_path)
+            Refresh()
+        End Sub
+
+        ''' <summary>Reads the file again when it has changed since it was last read or saved.</summary>
+        Private Sub Refresh()
+            If File.GetLastWriteTimeUtc(m_Path) = m_Loaded Then Exit Sub
+            m_Loaded = File.GetLastWriteTimeUtc(m_Path)
+            m_Items.Clear()
+            For Each line As String In File.ReadAllLines(m_Path)
                 Dim pos As Integer = line.IndexOf("="c)
                 If pos > 0 Then m_Items.Add(New KeyValuePair(Of String, String)(line.Substring(0, pos).Trim(), line.Substring(pos + 1).Trim()))
             Next
@@ -30,6 +40,7 @@ Namespace Device
 
         ''' <summary>False when the device does not hold the item.</summary>
         Public Function Read(ByVal a_item As String, ByRef a_value As String) As Boolean
+            Refresh()
             Dim i As Integer = IndexOf(a_item)
             If i < 0 Then Return False
             a_value = m_Items(i).Value
@@ -38,10 +49,12 @@ Namespace Device
 
         ''' <summary>False when the device does not hold the item; otherwise stores and saves.</summary>
         Public Function Write(ByVal a_item As String, ByVal a_value As String) As Boolean
+            Refresh()
             Dim i As Integer = IndexOf(a_item)
             If i < 0 Then Return False
             m_Items(i) = New KeyValuePair(Of String, String)(a_item, a_value)
             File.WriteAllLines(m_Path, m_Items.Select(Function(p) p.Key & "=" & p.Value).ToArray())
+            m_Loaded = File.GetLastWriteTimeUtc(m_Path)
             Return True
         End Function
 

@@ -10,7 +10,7 @@ Public Class DiagnosisViewTests
 
     <Fact>
     Public Sub V3_Diagnosis_ReadsTheModeThenTheFlags_ActiveFirst_AndUpdatesCyclically()
-        Connect("IDENT=1", "COND_STATUS=0", "DIAGNOSIS=21000000", "DIAGNOSIS_EXT=000200000000")
+        Dim device = Connect("IDENT=1", "COND_STATUS=0", "DIAGNOSIS=21000000", "DIAGNOSIS_EXT=000200000000")
         Dim view = Open("ViewDiagnosis", DiagnosisArgs("IDENT"), Env())
         Dim std = Find(Of C1FlexGrid)(view, "FG_Std")
         Dim ext = Find(Of C1FlexGrid)(view, "FG_Ext")
@@ -21,11 +21,11 @@ Public Class DiagnosisViewTests
 
         Dim cyclic = Find(Of CheckBox)(view, "cbxCyclicUpdate")
         cyclic.Checked = True
-        Device.CDevice.Connected.Write("DIAGNOSIS", "00200000")
+        Edit(device, "DIAGNOSIS", "00200000")
         Pump(Function() Column(std, 0)(0) = "Maintenance required")
         cyclic.Checked = False
         Idle()
-        Device.CDevice.Connected.Write("DIAGNOSIS", "01000000")
+        Edit(device, "DIAGNOSIS", "01000000")
         Idle()
         Assert.Equal("Maintenance required", Column(std, 0)(0))
     End Sub
@@ -65,6 +65,12 @@ Public Class DiagnosisViewTests
         Dim std = Find(Of C1FlexGrid)(view, "FG_Std")
         Pump(Function() Column(std, 1)(1) = "True")
         Assert.Equal({"EEPROM", "Watchdog reset", "A/D converter"}, Column(std, 0))
+        ' The grid shows its caption and one whole flag; Down reaches the others.
+        Dim rows = CType(std.Controls(0), DataGridView)
+        Assert.Equal(1, rows.DisplayedRowCount(False))
+        Press(std, Keys.Down)
+        Press(std, Keys.Down)
+        Assert.Equal(2, rows.CurrentCell.RowIndex)
         Assert.Equal({"Timer", "Stack check"}, Column(Find(Of C1FlexGrid)(view, "FG_Ext"), 0))
     End Sub
 
@@ -89,28 +95,33 @@ Public Class DiagnosisViewTests
 
     <Fact>
     Public Sub V10_CompleteStatus_CyclicUpdate()
-        Connect(CompleteStatusDevice("00"))
+        Dim device = Connect(CompleteStatusDevice("00"))
         Dim view = Open("ViewCompleteStatus", CompleteStatusArgs(), Env())
         Dim grid = Find(Of C1FlexGrid)(view, "FG_Complete")
         Pump(Function() Column(grid, 0)(0) = "Simulation active")
         Find(Of CheckBox)(view, "cbxCyclicUpdate").Checked = True
-        Device.CDevice.Connected.Write("GROUP1", "01")
+        Edit(device, "GROUP1", "01")
         Pump(Function() Column(grid, 0)(0) = "Empty pipe")
     End Sub
 
     <Fact>
-    Public Sub V12_AlarmStatus_ShowsTheParameterUpdateBit_BothFunctions()
+    Public Sub V12_AlarmStatus_ShowsTheParameterUpdateBit_BothFunctions_AndUpdatesCyclically()
+        Dim device As String = Nothing
+        Dim view As Control = Nothing
+        Dim grid As C1FlexGrid = Nothing
         For Each name As String In {"ViewAlarmStatus", "ViewAlarms"}
-            Connect("ALARM_SUM=32768")
-            Dim view = Open(name, Args("FB|AI 1", "AlarmSum|0||ALARM_SUM"), Env())
-            Dim grid = Find(Of C1FlexGrid)(view, "FG_AlarmSum")
+            device = Connect("ALARM_SUM=32768")
+            view = Open(name, Args("FB|AI 1", "AlarmSum|0||ALARM_SUM"), Env())
+            grid = Find(Of C1FlexGrid)(view, "FG_AlarmSum")
             Pump(Function() Convert.ToString(grid(1, 1)) = "True")
             Assert.Equal("Parameter update", grid(1, 0))
             Assert.Contains("(AI 1)", Find(Of Label)(view, "lblHeader").Text)
         Next
-        Connect("ALARM_SUM=1")
-        Dim cleared = Find(Of C1FlexGrid)(Open("ViewAlarms", Args("FB|AI 1", "AlarmSum|32768||ALARM_SUM"), Env()), "FG_AlarmSum")
-        Pump(Function() Convert.ToString(cleared(1, 1)) = "False")
+        ' The first read after the check leaves the next one going.
+        Find(Of CheckBox)(view, "cbxCyclicUpdate").Checked = True
+        Idle()
+        Edit(device, "ALARM_SUM", "1")
+        Pump(Function() Convert.ToString(grid(1, 1)) = "False")
     End Sub
 
 End Class

@@ -14,32 +14,6 @@ Public Class HistoryViewTests
     End Function
 
     <Fact>
-    Public Sub V7_DiagnosisHistory_ResetsTheMarkedFlagsAfterThePassword()
-        Dim device = HistoryDevice()
-        Dim env = FrameCalls.Env()
-        Dim view = Open("ViewDiagnosisHistory", HistoryArgs(1, "IDENT"), env)
-        Dim std = Find(Of C1FlexGrid)(view, "FG_Std")
-        Dim resetMarked = Find(Of Button)(view, "btnResetMarkedFlags")
-        Pump(Function() Find(Of Button)(view, "btnUpdate").Enabled)
-        Assert.Equal({"Hardware failure electronics", "Measurement failure"}, Column(std, 0).Take(2).ToArray())
-        Assert.False(resetMarked.Enabled)
-
-        ' Marking a flag that is not set is undone; marking a set one enables the reset.
-        Click(std, 3, 2)
-        Assert.Equal("False", Convert.ToString(std(3, 2)))
-        Assert.False(resetMarked.Enabled)
-        Click(std, 2, 2)
-        Assert.True(resetMarked.Enabled)
-        resetMarked.PerformClick()
-        Pump(Function() Find(Of Button)(view, "btnUpdate").Enabled)
-        Assert.Equal("", Messages(env))
-        Assert.Equal("1234", DeviceValue(device, "PASSWORD"))
-        ' The keep mask clears bit 5 (Measurement failure) alone; the extension keeps all.
-        Assert.Equal("DFFFFFFF", DeviceValue(device, "HIST_STD"))
-        Assert.Equal("FFFFFFFFFFFF", DeviceValue(device, "HIST_EXT"))
-    End Sub
-
-    <Fact>
     Public Sub V7_DiagnosisHistory_ResetAll()
         Dim device = HistoryDevice()
         Dim view = Open("ViewDiagnosisHistory", HistoryArgs(1, "IDENT"), Env())
@@ -47,8 +21,9 @@ Public Class HistoryViewTests
         Pump(Function() resetAll.Enabled)
         resetAll.PerformClick()
         Pump(Function() resetAll.Enabled)
-        Assert.Equal({"00000000", "000000000000"}, {DeviceValue(device, "HIST_STD"), DeviceValue(device, "HIST_EXT")})
+        Assert.Equal({"1234", "00000000", "000000000000"}, {DeviceValue(device, "PASSWORD"), DeviceValue(device, "HIST_STD"), DeviceValue(device, "HIST_EXT")})
         Assert.Equal("False", Convert.ToString(Find(Of C1FlexGrid)(view, "FG_Std")(1, 1)))
+        Assert.False(Find(Of Button)(view, "btnResetMarkedFlags").Visible)
     End Sub
 
     <Fact>
@@ -82,6 +57,20 @@ Public Class HistoryViewTests
         resetAll.PerformClick()
         Pump(Function() resetAll.Enabled)
         Assert.Equal({"1234", "00000000", "000000000000"}, {DeviceValue(device, "PASSWORD"), DeviceValue(device, "HIST_STD"), DeviceValue(device, "HIST_EXT")})
+    End Sub
+
+    <Fact>
+    Public Sub V8_InternalHistory_ResetStoppedAtThePasswordShowsTheDeviceFlags()
+        Dim device = Connect("IDENT=1", "COND_STATUS=0", "HIST_STD=21000000", "HIST_EXT=000200000000")
+        Dim view = Open("ViewDiagInternHistory", HistoryArgs(1, "IDENT"), Env())
+        Dim std = Find(Of C1FlexGrid)(view, "FG_Std")
+        Dim resetAll = Find(Of Button)(view, "btnResetAllFlags")
+        Pump(Function() resetAll.Enabled)
+        resetAll.PerformClick()
+        Pump(Function() resetAll.Enabled)
+        Assert.Equal("21000000", DeviceValue(device, "HIST_STD"))
+        Assert.Equal({"Hardware failure electronics|True", "Measurement failure|True", "Hardware failure mechanics|False"},
+                     Enumerable.Range(1, 3).Select(Function(r) std(r, 0) & "|" & Convert.ToString(std(r, 1))).ToArray())
     End Sub
 
     <Fact>

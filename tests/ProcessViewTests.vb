@@ -100,7 +100,7 @@ Public Class ProcessViewTests
 
     <Fact>
     Public Sub V5_Measurement_ValueQualityLimitUnitAndBar_CyclicUpdate()
-        Connect("IDENT=1", "COND_STATUS=0", "AI_OUT=12.5", "AI_OUT_QUALITY=128", "AI_OUT_LIMIT=2", "AI_OUT_UNIT=1349", "AI_OUT_SCALE_0=0", "AI_OUT_SCALE_100=50")
+        Dim device = Connect("IDENT=1", "COND_STATUS=0", "AI_OUT=12.5", "AI_OUT_QUALITY=128", "AI_OUT_LIMIT=2", "AI_OUT_UNIT=1349", "AI_OUT_SCALE_0=0", "AI_OUT_SCALE_100=50")
         Dim view = Open("ViewMeasurement", MeasurementArgs(True), Env())
         Dim value = Find(Of CParameterControl)(view, "pcOutVal")
         Pump(Function() value.Proc = "12.5")
@@ -109,7 +109,7 @@ Public Class ProcessViewTests
         Assert.Equal(0.25, bar.Fraction, 9)
 
         Find(Of CheckBox)(view, "cbxCyclicUpdate").Checked = True
-        Global.Device.CDevice.Connected.Write("AI_OUT", "40")
+        Edit(device, "AI_OUT", "40")
         Pump(Function() value.Proc = "40")
         Assert.Equal(0.8, bar.Fraction, 9)
     End Sub

@@ -16,6 +16,11 @@ Public Module Views
         Return File.ReadAllLines(a_path).First(Function(l) l.StartsWith(a_item & "=")).Substring(a_item.Length + 1)
     End Function
 
+    ''' <summary>The user edits the device file: a_item takes a_value.</summary>
+    Public Sub Edit(ByVal a_path As String, ByVal a_item As String, ByVal a_value As String)
+        File.WriteAllLines(a_path, File.ReadAllLines(a_path).Select(Function(l) If(l.StartsWith(a_item & "="), a_item & "=" & a_value, l)).ToArray())
+    End Sub
+
     ''' <summary>Calls the view function by name and shows the view in the frame's window.</summary>
     Public Function Open(ByVal a_function As String, ByVal a_args() As IFunctionArgument, ByVal a_env As Frame.CFrameEnvironment) As Control
         Dim view = CType(CallFunction(a_function, a_args, a_env), IExternGUIControl)
@@ -65,6 +70,12 @@ Public Module Views
     Public Function Column(ByVal a_grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal a_col As Integer) As String()
         Return Enumerable.Range(1, a_grid.Rows.Count - 1).Select(Function(r) Convert.ToString(a_grid(r, a_col))).ToArray()
     End Function
+
+    ''' <summary>The user presses a key in the grid.</summary>
+    Public Sub Press(ByVal a_grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal a_key As Keys)
+        Dim view = CType(a_grid.Controls(0), DataGridView)
+        GetType(DataGridView).GetMethod("ProcessDataGridViewKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(view, {New KeyEventArgs(a_key)})
+    End Sub
 
     ''' <summary>The user clicks a cell of the grid.</summary>
     Public Sub Click(ByVal a_grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal a_row As Integer, ByVal a_col As Integer)

@@ -216,7 +216,7 @@ Public Class CAlarmStatus : Inherits JALDETO.GUI.CJaldetoAuxPrivateGUIComm
 
         ' Each successful read starts the next one while the box is checked, which gives the
         ' cyclic polling. The connection is closed and the state reset only on the Else branch.
-        If Me.cbxCyclicUpdate.Checked = True Then Me.ReadAlarms() Else : CloseConnection() : Me.m_State = eStates.NoAction
+        If Me.cbxCyclicUpdate.Checked = True Then Me.ReadAlarms() Else CloseConnection() : Me.m_State = eStates.NoAction
         Me.UpdateGUI()
 
 

@@ -468,8 +468,8 @@ Public Class CDiagInternHistory
 
     ''' <summary>
     ''' Update runs ReadCondensedMode, then ReadDiagnosis, then closes. Reset runs
-    ''' ReadCondensedMode, then WriteResetMasks, then ReadDiagnosis, then closes. The connection
-    ''' stays open between the steps.
+    ''' ReadCondensedMode, then WritePassword, then WriteResetMasks, then ReadDiagnosis, then
+    ''' closes. The connection stays open between the steps.
     ''' </summary>
     Private Sub OperationWithDevice_Success() Handles Me.CommTransactionsFinished
         Select Case m_CommAction
@@ -478,6 +478,7 @@ Public Class CDiagInternHistory
                 Call InitStandardDiagnosisFlexGrid(Me.AppEnvironment)
                 Call SetLanguage(Me.AppEnvironment.Language)
                 'again... is necessary, because the standard grid has been initialized (grid values are gone)
+                Call UpdateGUI()
                 Select Case m_State
                     Case eStates.ReadData_InProgress
                         Call ReadDiagnosisHistory()

@@ -147,6 +147,7 @@ Partial Class CDiagnosisHistory
         Me.btnResetMarkedFlags.Text = "Reset Marked"
         Me.btnResetMarkedFlags.TranslatorKey = Nothing
         Me.btnResetMarkedFlags.UseVisualStyleBackColor = False
+        Me.btnResetMarkedFlags.Visible = False
         '
         'CJaldetoButton1
         '

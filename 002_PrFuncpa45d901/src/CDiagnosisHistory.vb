@@ -53,7 +53,7 @@ Public Class CDiagnosisHistory
 
     ''' <summary>
     ''' Records what the user started. After the condensed mode read, this decides whether the
-    ''' history is read or the reset masks are written.
+    ''' history is read or the service password and then the reset masks are written.
     ''' </summary>
     Private Enum eStates As Integer
         NoAction = 0
@@ -634,7 +634,7 @@ Public Class CDiagnosisHistory
 
     Private Sub btnUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdate.Click
         ' Every sequence starts with the condensed mode read. Update then reads the history, and
-        ' the reset buttons write masks and then read the history.
+        ' the reset buttons write the service password, then the masks, and then read the history.
         If OpenConnection(TValidateType.VALIDATE_DD) Then
             m_State = eStates.ReadData_InProgress
             SetButtonState(False)
@@ -661,9 +661,9 @@ Public Class CDiagnosisHistory
     End Sub
 
     ''' <summary>
-    ''' Chain of steps: condensed mode read, then history read or mask write. After a mask write the
-    ''' history is read again, so every successful sequence ends in ReadDiagnosis, which closes the
-    ''' connection.
+    ''' Chain of steps: condensed mode read, then history read, or password write and mask write.
+    ''' After a mask write the history is read again, so every successful sequence ends in
+    ''' ReadDiagnosis, which closes the connection.
     ''' </summary>
     Private Sub OperationWithDevice_Success() Handles MyBase.CommTransactionsFinished
         Select Case m_CommAction
@@ -673,7 +673,7 @@ Public Class CDiagnosisHistory
                 'the store/reset table is changed
                 InitStandardDiagnosisFlexGrid(Me.AppEnvironment)
                 ' Rebuilding the standard table leaves the names empty, and SetLanguage fills them
-                ' again; UpdateGUI gives each flag its row again, which the reset masks read.
+                ' again in table order; UpdateGUI puts the names and values in step again.
                 Me.SetLanguage(Me.AppEnvironment.Language)
                 Me.UpdateGUI()
                 Select Case m_State
