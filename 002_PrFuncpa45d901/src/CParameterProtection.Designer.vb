@@ -134,7 +134,6 @@ Partial Class CParameterProtection
         'txtPassword
         '
         Me.txtPassword.Font = New System.Drawing.Font("Arial", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.txtPassword.UseSystemPasswordChar = True
         Me.txtPassword.Location = New System.Drawing.Point(268, 110)
         Me.txtPassword.Name = "txtPassword"
         Me.txtPassword.Size = New System.Drawing.Size(180, 21)

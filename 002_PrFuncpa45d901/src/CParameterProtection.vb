@@ -1,33 +1,39 @@
 Imports MIDETRA.DTM.PrivateFunctions
 Imports PrFunc_pa45d901.GeneralUse
 
-''' <summary>
-''' The device's parameter protection: the write lock (bit value 128) and the password protection
-''' (bit value 16) of the protection state, the DTM access level, and the service password to write.
-''' </summary>
 Public Class CParameterProtection
     Inherits JALDETO.GUI.CJaldetoAuxPrivateGUIComm
 
+#Region "private constants"
+    ''' <summary>
+    ''' Indexes into the function-argument array. The protection state holds the write lock (bit
+    ''' value 128) and the password protection (bit value 16).
+    ''' </summary>
     Private Const C_ProtectionState As Integer = 0
     Private Const C_ServicePassword As Integer = 1
     Private Const C_DTM_AccessLevel As Integer = 2
+#End Region
 
+#Region "private types"
     Private Enum eStates
         NoAction = 0
         ReadData
         WritePassword
     End Enum
+#End Region
 
+#Region "private vars"
     Private m_State As eStates
     Private m_IsConnectionOpened As Boolean
+#End Region
 
-    Sub New(ByVal a_args() As IFunctionArgument, ByVal a_env As IAppEnvironment)
+    Public Sub New(ByVal a_args() As IFunctionArgument, ByVal a_env As IAppEnvironment)
         MyBase.New(a_args, a_env)
         Me.InitializeComponent()
         PrivateInit(a_args, a_env)
     End Sub
 
-    Sub New()
+    Public Sub New()
         MyBase.New()
         Me.InitializeComponent()
     End Sub
@@ -56,6 +62,7 @@ Public Class CParameterProtection
         End Try
     End Sub
 
+#Region "general"
     Private Sub PrivateInit(ByVal a_args() As IFunctionArgument, ByVal a_env As IAppEnvironment)
         Me.BackColor = JALDETO.GUI.CStyleGuideColors.COLOR_BACK_APP_AREA
         Me.lblHeader.BackColor = JALDETO.GUI.CStyleGuideColors.COLOR_BACKGROUND
@@ -70,10 +77,18 @@ Public Class CParameterProtection
     End Sub
 
     Private Sub UpdateGUI()
-        Dim state As Integer = Me.FunctionArguments(C_ProtectionState).IntValue
+        Dim l_state As Integer = Me.FunctionArguments(C_ProtectionState).IntValue
         With Me.Translator
-            Me.lblLockedState.Text = .GetEntry(If((state And 128) = 128, "PP_On", "PP_Off"))
-            Me.lblPasswordProtectionState.Text = .GetEntry(If((state And 16) = 16, "PP_On", "PP_Off"))
+            If (l_state And 128) = 128 Then
+                Me.lblLockedState.Text = .GetEntry("PP_On")
+            Else
+                Me.lblLockedState.Text = .GetEntry("PP_Off")
+            End If
+            If (l_state And 16) = 16 Then
+                Me.lblPasswordProtectionState.Text = .GetEntry("PP_On")
+            Else
+                Me.lblPasswordProtectionState.Text = .GetEntry("PP_Off")
+            End If
         End With
         Me.lblAccessLevelValue.Text = Me.FunctionArguments(C_DTM_AccessLevel).Value
     End Sub
@@ -83,7 +98,9 @@ Public Class CParameterProtection
         Me.btnRead.Enabled = ena
         Me.btnWrite.Enabled = ena
     End Sub
+#End Region
 
+#Region "communication with device"
     Private Function OpenConnection(ByVal a_type As TValidateType) As Boolean
         If m_IsConnectionOpened Then
             Return False
@@ -110,7 +127,9 @@ Public Class CParameterProtection
         m_State = eStates.ReadData
         Me.ReadFromDevice(args)
     End Sub
+#End Region
 
+#Region "eventhandler"
     Private Sub btnRead_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRead.Click
         If OpenConnection(TValidateType.read) Then
             SetButtonState(False)
@@ -159,5 +178,6 @@ Public Class CParameterProtection
         SetButtonState(True)
         UpdateGUI()
     End Sub
+#End Region
 
 End Class

@@ -2,27 +2,29 @@ Imports MIDETRA.DTM.PrivateFunctions
 Imports PrFunc_pa45d901.GeneralUse
 Imports ICS.DTM.Comm_PB.BMCP
 
-''' <summary>
-''' The bus master configuration part of argument 0, the value that CUtils.SetStatusMode edits:
-''' its user parameter data in hex, and the status mode that the last byte selects (00 classic,
-''' 01 condensed). It reads nothing from the device.
-''' </summary>
 Public Class CShowBMCP
     Inherits JALDETO.GUI.CJaldetoAuxPrivateGUIComm
 
+#Region "Constants"
+    ''' <summary>
+    ''' Argument 0 holds the bus master configuration, the value that CUtils.SetStatusMode edits.
+    ''' It is shown as it is: nothing is read from the device.
+    ''' </summary>
     Private Const C_BMCP As Integer = 0
+#End Region
 
-    Sub New(ByVal a_args() As IFunctionArgument, ByVal a_env As IAppEnvironment)
+    Public Sub New(ByVal a_args() As IFunctionArgument, ByVal a_env As IAppEnvironment)
         MyBase.New(a_args, a_env)
         Me.InitializeComponent()
         PrivateInit(a_args, a_env)
     End Sub
 
-    Sub New()
+    Public Sub New()
         MyBase.New()
         Me.InitializeComponent()
     End Sub
 
+#Region "Overrided Functions"
     Public Overrides Function Close() As Boolean
         Me.Dispose(True)
         Return MyBase.Close()
@@ -41,7 +43,9 @@ Public Class CShowBMCP
             CUtils.ShowException(System.Reflection.MethodBase.GetCurrentMethod, ex, Me.AppEnvironment)
         End Try
     End Sub
+#End Region
 
+#Region "Private Functions"
     Private Sub PrivateInit(ByVal a_args() As IFunctionArgument, ByVal a_env As IAppEnvironment)
         Me.BackColor = JALDETO.GUI.CStyleGuideColors.COLOR_BACK_APP_AREA
         Me.lblHeader.BackColor = JALDETO.GUI.CStyleGuideColors.COLOR_BACKGROUND
@@ -51,14 +55,20 @@ Public Class CShowBMCP
         Me.SetLanguage(a_env.Language)
     End Sub
 
+    ''' <summary>
+    ''' Shows the user parameter data in hex, and the status mode that its last byte selects (00
+    ''' classic, 01 condensed), as SetStatusMode writes it.
+    ''' </summary>
     Private Sub UpdateGUI()
         Dim BMCPSlave As New CSlaveBMCP(True)
-        BMCPSlave.SetBMCP(Me.FunctionArguments(C_BMCP).Value)
+        Dim tmpUserData As String
+        Dim tmpLastByte As String = ""
 
-        Dim userData As String = BMCPSlave.Prm_User_Prm_Data
-        Me.txtUserPrmData.Text = userData
-        ' The last byte selects the status mode, as SetStatusMode writes it.
-        Select Case If(userData.Length >= 2, userData.Substring(userData.Length - 2), "")
+        BMCPSlave.SetBMCP(Me.FunctionArguments(C_BMCP).Value)
+        tmpUserData = BMCPSlave.Prm_User_Prm_Data
+        Me.txtUserPrmData.Text = tmpUserData
+        If tmpUserData.Length >= 2 Then tmpLastByte = tmpUserData.Substring(tmpUserData.Length - 2)
+        Select Case tmpLastByte
             Case "00"
                 Me.lblStatusModeValue.Text = Me.Translator.GetEntry("BMCP_Classic")
             Case "01"
@@ -67,5 +77,6 @@ Public Class CShowBMCP
                 Me.lblStatusModeValue.Text = ""
         End Select
     End Sub
+#End Region
 
 End Class

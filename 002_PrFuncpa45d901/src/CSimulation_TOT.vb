@@ -2,10 +2,6 @@ Imports PrFunc_pa45d901.GeneralUse.CUtils
 Imports MIDETRA.DTM.PrivateFunctions
 Imports PrFunc_pa45d901.GeneralUse
 
-''' <summary>
-''' The totalizer block's counterpart of CSimulation_AI: the total with its unit, quality and
-''' status, the block mode, and Read, Write and Write+Read with the same rules.
-''' </summary>
 Public Class CSimulation_TOT
     Inherits JALDETO.GUI.CJaldetoAuxPrivateGUIComm
 
@@ -80,7 +76,7 @@ Public Class CSimulation_TOT
                 Me.lblOUT_Quality.Text = .GetEntry("Sim_Quality")
                 Me.lblOUT_Status.Text = .GetEntry("Sim_Status")
 
-                Me.lblMode.Text = .GetEntry("SimTot_Mode")
+                Me.lblMode.Text = .GetEntry("Sim_AI_Mode")
                 Me.lblActualMode.Text = .GetEntry("Sim_AI_ActualMode")
                 Me.lblTargetMode.Text = .GetEntry("Sim_AI_TargetMode")
 
@@ -98,6 +94,9 @@ Public Class CSimulation_TOT
 #Region "PrivateMethods"
 
     Private Sub PrivateInit(ByVal a_args() As IFunctionArgument, ByVal a_env As IAppEnvironment)
+        Dim tmpList As String
+        Dim tmpArr As String(,)
+        Dim index As Integer
 
         Me.BackColor = JALDETO.GUI.CStyleGuideColors.COLOR_BACK_APP_AREA
 
@@ -112,14 +111,25 @@ Public Class CSimulation_TOT
         Me.InitQualityArray(a_env)
         Me.LoadVListToArray(m_Status, a_args(SimData.StatusTable).Value, a_env)
 
+        tmpList = GetValueList(a_args(SimData.FB_ModeTable).Value, "Value", "Name", a_env)
+        tmpArr = ValueListToArray(tmpList)
+
         ' The modes 8 (AUTO), 16 (MAN) and 128 (O/S) are offered in this order, named from the
         ' FB_ModeTable value list, as on the AI page.
-        Dim tmpArr As String(,) = ValueListToArray(GetValueList(a_args(SimData.FB_ModeTable).Value, "Value", "Name", a_env))
-        Me.m_FB_Mode = New String(,) {{"8", ""}, {"16", ""}, {"128", ""}}
-        For index As Integer = 0 To (tmpArr.Length \ 2) - 1
-            For mode As Integer = 0 To 2
-                If m_FB_Mode(mode, 0) = tmpArr(index, 0) Then m_FB_Mode(mode, 1) = tmpArr(index, 1)
-            Next
+        Me.m_FB_Mode = New String(2, 1) {}
+        Me.m_FB_Mode(0, 0) = "8"
+        Me.m_FB_Mode(1, 0) = "16"
+        Me.m_FB_Mode(2, 0) = "128"
+        For index = 0 To (tmpArr.Length \ 2) - 1
+            If (m_FB_Mode(0, 0) = tmpArr(index, 0)) Then
+                m_FB_Mode(0, 1) = tmpArr(index, 1)
+            End If
+            If (m_FB_Mode(1, 0) = tmpArr(index, 0)) Then
+                m_FB_Mode(1, 1) = tmpArr(index, 1)
+            End If
+            If (m_FB_Mode(2, 0) = tmpArr(index, 0)) Then
+                m_FB_Mode(2, 1) = tmpArr(index, 1)
+            End If
         Next
 
         Me.Translator.AddDictionaryFile("PrFunc_pa45d901")
@@ -131,45 +141,58 @@ Public Class CSimulation_TOT
     End Sub
 
     Private Sub LoadVListToArray(ByRef a_arr As String(,), ByVal a_TableName As String, ByVal a_env As IAppEnvironment)
-        a_arr = ValueListToArray(GetValueList(a_TableName, "Value", "Name", a_env))
+        Dim list As String = GetValueList(a_TableName, "Value", "Name", a_env)
+        a_arr = ValueListToArray(list)
     End Sub
 
-    ''' <summary>
-    ''' Fills the combo box from the list, translating "$" names; the selection is kept.
-    ''' </summary>
-    Private Sub SetVListToCombobox(ByVal a_cbx As ComboBox, ByVal a_arr As String(,))
-        Dim tmp As Integer = a_cbx.SelectedIndex
+    Private Sub SetVListToCombobox(ByVal a_cbx As ComboBox, ByVal a_arr As String(,), Optional ByVal a_Val As Integer = 0)
+        Dim listLen As Integer = a_arr.Length \ 2
+        Dim value As String
+        Dim index As Integer
+        Dim tmp As Integer
+        tmp = a_cbx.SelectedIndex
         a_cbx.Items.Clear()
-        For index As Integer = 0 To (a_arr.Length \ 2) - 1
-            a_cbx.Items.Add(Translate(a_arr(index, 1)))
+        For index = 0 To (listLen - 1)
+            value = a_arr(index, 1)
+            If value.StartsWith("$") Then value = Me.Translator.GetEntry(value.Remove(0, 1))
+            a_cbx.Items.Add(value)
+            If CInt(a_arr(index, 0)) = a_Val Then tmp = index
         Next
         If tmp < 0 Or tmp >= a_cbx.Items.Count Then tmp = 0
         a_cbx.SelectedIndex = tmp
     End Sub
 
-    Private Function Translate(ByVal a_text As String) As String
-        If a_text.StartsWith("$") Then Return Me.Translator.GetEntry(a_text.Remove(0, 1))
-        Return a_text
-    End Function
-
-    ''' <summary>
-    ''' The row whose code is a_Val; 0 when no code matches.
-    ''' </summary>
     Private Function GetCorrespondingIndex(ByVal a_arr As String(,), ByVal a_Val As Integer) As Integer
-        For index As Integer = 0 To (a_arr.Length \ 2) - 1
-            If CInt(a_arr(index, 0)) = a_Val Then Return index
+        Dim listLen As Integer = a_arr.Length \ 2
+        Dim index As Integer
+        Dim tmp As Integer = 0
+
+        For index = 0 To (listLen - 1)
+            If CInt(a_arr(index, 0)) = a_Val Then
+                tmp = index
+                Exit For
+            End If
         Next
-        Return 0
+        Return tmp
+
     End Function
 
-    ''' <summary>
-    ''' The name of the row whose code is a_Val; "NDEF" when no code matches.
-    ''' </summary>
     Private Function GetCorrespondingText(ByVal a_arr As String(,), ByVal a_Val As Integer) As String
-        For index As Integer = 0 To (a_arr.Length \ 2) - 1
-            If CInt(a_arr(index, 0)) = a_Val Then Return Translate(a_arr(index, 1))
+        Dim listLen As Integer = a_arr.Length \ 2
+        Dim index As Integer
+        Dim tmp As String = "NDEF"
+
+        For index = 0 To (listLen - 1)
+            If CInt(a_arr(index, 0)) = a_Val Then
+                tmp = a_arr(index, 1)
+                Exit For
+            End If
         Next
-        Return "NDEF"
+
+        If tmp.StartsWith("$") Then tmp = Me.Translator.GetEntry(tmp.Remove(0, 1))
+
+        Return tmp
+
     End Function
 
     Private Sub InitQualityArray(ByVal a_env As IAppEnvironment)
@@ -188,6 +211,7 @@ Public Class CSimulation_TOT
     End Sub
 
     Private Sub UpdateGUI()
+        Dim unit As String
         Try
             ' The OUT inputs are editable only with target MAN.
             Me.txtOUT_Val.Enabled = IsBlockMode_MAN()
@@ -195,7 +219,7 @@ Public Class CSimulation_TOT
             Me.cbxOUT_Status.Enabled = IsBlockMode_MAN()
 
             ' The unit stays blank until the first successful read.
-            Dim unit As String = GetCorrespondingText(m_Unit, Me.FunctionArguments(SimData.OUT_Unit).IntValue)
+            unit = GetCorrespondingText(m_Unit, Me.FunctionArguments(SimData.OUT_Unit).IntValue)
             If Me.m_InitialState Then unit = ""
             Me.lblOUT_Unit.Text = unit
 
@@ -274,13 +298,17 @@ Public Class CSimulation_TOT
 
     End Sub
 
-    Private Sub TextBox_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtOUT_Val.Leave
+    Private Sub TextBox_Leave(ByVal sender As System.Object, _
+                   ByVal e As System.EventArgs) Handles txtOUT_Val.Leave
+        Dim txtBox As TextBox = CType(sender, TextBox)
+
+        ' As on the AI page, invalid text is reverted to the value before the edit when possible.
         If Me.m_ControlToTerminate Then Exit Sub
-        If Not IsNumeric(Me.txtOUT_Val.Text) Then
+        If Not IsNumeric(txtBox.Text) Then
             FrameMessage(Me.AppEnvironment, "$msg_IncorrectInput", "$cpt_InputError", MessageBoxButtons.OK, MessageBoxIcon.Hand, MessageBoxDefaultButton.Button1)
-            If Me.txtOUT_Val.CanUndo Then Me.txtOUT_Val.Undo()
+            If txtBox.CanUndo Then txtBox.Undo()
         End If
-        Me.txtOUT_Val.ClearUndo()
+        txtBox.ClearUndo()
     End Sub
 
 #Region "EventHandler"
