@@ -12,14 +12,12 @@ Namespace ICS.DTM.Comm_PB.BMCP
         Private Const PRM_LEN_POS As Integer = 16 * 2
         Private Const STD_PRM_BYTES As Integer = 7
 
-        Private ReadOnly m_MsbFirst As Boolean
         Private m_Head As String = ""
         Private m_StdPrm As String = ""
         Private m_Rest As String = ""
 
-        ''' <summary>a_MsbFirst: the two length fields are most significant byte first.</summary>
+        ''' <summary>The two length fields are most significant byte first, as both callers ask.</summary>
         Public Sub New(ByVal a_MsbFirst As Boolean)
-            m_MsbFirst = a_MsbFirst
         End Sub
 
         Public Property Prm_User_Prm_Data() As String = ""
@@ -40,14 +38,11 @@ Namespace ICS.DTM.Comm_PB.BMCP
         End Function
 
         Private Function ReadWord(ByVal a_hex As String) As Integer
-            If Not m_MsbFirst Then a_hex = a_hex.Substring(2, 2) & a_hex.Substring(0, 2)
             Return Convert.ToInt32(a_hex, 16)
         End Function
 
         Private Function WriteWord(ByVal a_value As Integer) As String
-            Dim hex As String = a_value.ToString("X4")
-            If Not m_MsbFirst Then hex = hex.Substring(2, 2) & hex.Substring(0, 2)
-            Return hex
+            Return a_value.ToString("X4")
         End Function
     End Class
 

@@ -11,12 +11,10 @@ Namespace C1.Win.C1FlexGrid
     Public Enum TextAlignEnum
         LeftCenter
         CenterCenter
-        RightCenter
     End Enum
 
     Public Enum HighLightEnum
         Never
-        Always
     End Enum
 
     Public Class CellStyle
@@ -25,13 +23,9 @@ Namespace C1.Win.C1FlexGrid
     End Class
 
     Public Class CellStyleCollection
-        Private ReadOnly m_Styles As New Dictionary(Of String, CellStyle)
-
         ''' <summary>A new style named a_name, copied from a_basedOn.</summary>
         Public Function Add(ByVal a_name As String, ByVal a_basedOn As CellStyle) As CellStyle
-            Dim style As New CellStyle With {.TextAlign = a_basedOn.TextAlign, .BackColor = a_basedOn.BackColor}
-            m_Styles(a_name) = style
-            Return style
+            Return New CellStyle With {.TextAlign = a_basedOn.TextAlign, .BackColor = a_basedOn.BackColor}
         End Function
     End Class
 
@@ -173,10 +167,7 @@ Namespace C1.Win.C1FlexGrid
         Public ReadOnly Property Styles() As CellStyleCollection
         Public Property StyleInfo() As String
         Public Property AutoResize() As Boolean
-        Public Property HighLight() As HighLightEnum
-            Get
-                Return If(m_View.DefaultCellStyle.SelectionBackColor = m_View.DefaultCellStyle.BackColor, HighLightEnum.Never, HighLightEnum.Always)
-            End Get
+        Public WriteOnly Property HighLight() As HighLightEnum
             Set(ByVal a_value As HighLightEnum)
                 If a_value = HighLightEnum.Never Then
                     m_View.DefaultCellStyle.SelectionBackColor = m_View.DefaultCellStyle.BackColor
@@ -288,7 +279,6 @@ Namespace C1.Win.C1FlexGrid
             Dim style As DataGridViewCellStyle = CellStyleOf(a_row, a_col)
             Dim align As TextAlignEnum = TextAlignEnum.LeftCenter
             If style.Alignment = DataGridViewContentAlignment.MiddleCenter Then align = TextAlignEnum.CenterCenter
-            If style.Alignment = DataGridViewContentAlignment.MiddleRight Then align = TextAlignEnum.RightCenter
             Return New CellStyle With {.TextAlign = align, .BackColor = style.BackColor}
         End Function
 
@@ -296,7 +286,6 @@ Namespace C1.Win.C1FlexGrid
             Dim style As DataGridViewCellStyle = CellStyleOf(a_row, a_col)
             Select Case a_style.TextAlign
                 Case TextAlignEnum.CenterCenter : style.Alignment = DataGridViewContentAlignment.MiddleCenter
-                Case TextAlignEnum.RightCenter : style.Alignment = DataGridViewContentAlignment.MiddleRight
                 Case Else : style.Alignment = DataGridViewContentAlignment.MiddleLeft
             End Select
             style.BackColor = a_style.BackColor
@@ -331,7 +320,6 @@ End Namespace
 
 Namespace C1.Win.C1FlexGrid.Util.BaseControls
     Public Enum BorderStyleEnum
-        None
         FixedSingle
     End Enum
 End Namespace

@@ -69,7 +69,7 @@ Namespace JALDETO.GUI.Controls
         End Property
 
         ''' <summary>The filled part of the bar, 0 to 1; 0 for an empty scale.</summary>
-        Public ReadOnly Property Fraction() As Double
+        Private ReadOnly Property Fraction() As Double
             Get
                 If m_ScaleMax <= m_ScaleMin Then Return 0
                 Return Math.Max(0, Math.Min(1, (m_Value - m_ScaleMin) / (m_ScaleMax - m_ScaleMin)))
@@ -194,14 +194,7 @@ Namespace JALDETO.GUI.Controls
             Dim row As Integer = table.findRowIndex(table.indexOfColumn("Value"), a_value.ToString())
             If row < 0 Then Return a_value.ToString()
             Dim name As String = table.getItem("Name", row)
-            If name.StartsWith("$") Then
-                If m_Translator Is Nothing Then
-                    m_Translator = New CJaldetoPrivateGUITranslator(AppEnv)
-                    m_Translator.AddDictionaryFile("DTMDataModel")
-                    m_Translator.RunTranslation(AppEnv.Language)
-                End If
-                name = m_Translator.GetEntry(name.Substring(1))
-            End If
+            If name.StartsWith("$") Then name = m_Translator.GetEntry(name.Substring(1))
             Return name
         End Function
     End Class

@@ -7,18 +7,8 @@ Imports Microsoft.Win32
 Namespace DtmMainLib.DtmMain
 
     Public Class CDtmMainPrototypeProfibus
-        Private ReadOnly m_InstallationPath As String
-
-        ''' <summary>a_standAlone: the DTM runs without a frame (not used by the stand-in).</summary>
         Public Sub New(ByVal a_installationPath As String, ByVal a_standAlone As Boolean)
-            m_InstallationPath = a_installationPath
         End Sub
-
-        Public ReadOnly Property InstallationPath() As String
-            Get
-                Return m_InstallationPath
-            End Get
-        End Property
 
         ''' <summary>The runtime context that the frame gives the DTM; Nothing before.</summary>
         Public Property RTContext() As Object

@@ -50,18 +50,6 @@ Namespace JALDETO.GUI
 
     Public Class CCommunicationItemEventArgs
         Implements ICommunicationItemEventArgs
-
-        Private ReadOnly m_Item As String
-
-        Public Sub New(ByVal a_item As String)
-            m_Item = a_item
-        End Sub
-
-        Public ReadOnly Property CommunicationItem() As String Implements ICommunicationItemEventArgs.CommunicationItem
-            Get
-                Return m_Item
-            End Get
-        End Property
     End Class
 
     ''' <summary>
@@ -152,8 +140,7 @@ Namespace JALDETO.GUI
                     End If
                 End If
                 If Not done Then
-                    Dim failed As New CCommunicationItemEventArgs(arg.CommunicationItem)
-                    Later(Sub() RaiseEvent CommTransactionsFinishedWithError(failed))
+                    Later(Sub() RaiseEvent CommTransactionsFinishedWithError(New CCommunicationItemEventArgs()))
                     Return
                 End If
             Next

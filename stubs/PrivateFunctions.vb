@@ -64,7 +64,6 @@ Namespace MIDETRA.DTM.PrivateFunctions
     End Interface
 
     Public Interface ICommunicationItemEventArgs
-        ReadOnly Property CommunicationItem() As String
     End Interface
 
     ''' <summary>
