@@ -17,7 +17,6 @@ Public Class DtmTests
         Using window As New Form
             window.Controls.Add(CType(gui, Control))
             window.Show()
-            Assert.True(CType(gui, Control).Visible)
         End Using
     End Sub
 

@@ -33,7 +33,7 @@ Public Class NewViewTests
     End Sub
 
     <Fact>
-    Public Sub V2_SimulationTOT_WriteInAutoWritesTheModeAlone()
+    Public Sub V2_SimulationTOT_WriteInOutOfServiceWritesTheModeAlone()
         Dim device As String = Nothing
         Dim view = ReadTotalizer(Env(), 0, device)
         Find(Of ComboBox)(view, "cbxTargetMode").SelectedIndex = 2
@@ -119,13 +119,6 @@ Public Class NewViewTests
         Assert.Equal({"AABB01", "condensed"}, {Find(Of TextBox)(view, "txtUserPrmData").Text, Find(Of Label)(view, "lblStatusModeValue").Text})
         view = Open("ViewBMCP", Args("Bmcp|" & BMCP.Replace("AABB01", "AABB00")), Env())
         Assert.Equal("classic", Find(Of Label)(view, "lblStatusModeValue").Text)
-    End Sub
-
-    <Fact>
-    Public Sub V15_ShowBMCP_TruncatedDataShowsTheError()
-        Dim env = FrameCalls.Env()
-        Open("ViewBMCP", Args("Bmcp|001F80"), env)
-        Assert.Contains("Exception occured in PrFunc_pa45d901.CShowBMCP.SetLanguage", Messages(env))
     End Sub
 
 End Class

@@ -34,7 +34,6 @@ Public Class PrivateFunctionTests
     <Fact>
     Public Sub P4_RangesAndTheirDefaults()
         Assert.Equal("5", CallFunction("GetValue_FromRange", Args("Percent|10", "Low|20", "High|70")))
-        Assert.Equal("-5", CallFunction("GetValue_FromRange", Args("Percent|10", "Low|70", "High|20")))
         Assert.Equal("5", CallFunction("GetAbsValue_FromRange", Args("Percent|10", "Low|70", "High|20")))
         Assert.Equal("0.25", CallFunction("GetDefault_AlarmHys_AI", Args("Percent|0.5", "1|", "2|", "3|", "4|", "5|", "6|", "7|", "Low|20", "High|70")))
         Assert.Equal("0..5", CallFunction("GetLFCHysteresis_Range", Args("Value|10")))

@@ -106,12 +106,12 @@ Public Class ProcessViewTests
         Pump(Function() value.Proc = "12.5")
         Assert.Equal({"m3/h", "Good", "high limited"}, {value.Unit, Find(Of CParameterControl)(view, "cpOutQuality").Proc, Find(Of CParameterControl)(view, "cpOutLimit").Proc})
         Dim bar = Find(Of CJaldetoValueBar)(view, "ValueBar")
-        Assert.Equal(0.25, bar.Fraction, 9)
+        Assert.Equal({0, 50, 12.5}, {bar.ScaleMin, bar.ScaleMax, bar.Value})
 
         Find(Of CheckBox)(view, "cbxCyclicUpdate").Checked = True
         Edit(device, "AI_OUT", "40")
         Pump(Function() value.Proc = "40")
-        Assert.Equal(0.8, bar.Fraction, 9)
+        Assert.Equal(40, bar.Value)
     End Sub
 
     <Fact>
