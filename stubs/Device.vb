@@ -25,8 +25,9 @@ Namespace Device
 
         ''' <summary>Reads the file again when it has changed since it was last read or saved.</summary>
         Private Sub Refresh()
-            If File.GetLastWriteTimeUtc(m_Path) = m_Loaded Then Exit Sub
-            m_Loaded = File.GetLastWriteTimeUtc(m_Path)
+            Dim written As DateTime = File.GetLastWriteTimeUtc(m_Path)
+            If written = m_Loaded Then Exit Sub
+            m_Loaded = written
             m_Items.Clear()
             For Each line As String In File.ReadAllLines(m_Path)
                 Dim pos As Integer = line.IndexOf("="c)
