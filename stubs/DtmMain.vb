@@ -30,7 +30,7 @@ End Namespace
 Namespace FDT.Common.Data
 
     Public Enum RTCommProtocolId
-        Hart
+        Profibus
     End Enum
 
 End Namespace

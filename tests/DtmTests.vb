@@ -24,7 +24,7 @@ Public Class DtmTests
     Public Sub D3_Registration_RecordsAndRemovesTheDtmType()
         Dim registered As New IO.StringWriter
         Frame.Frame.Register(True, registered)
-        Assert.Contains("{1CEB0975-1C50-48F2-97EC-F7F1380C6642} ProgId=pa45d901_1_00.CDtmGUIControl Protocol=Hart", registered.ToString(), StringComparison.OrdinalIgnoreCase)
+        Assert.Contains("{1CEB0975-1C50-48F2-97EC-F7F1380C6642} ProgId=pa45d901_1_00.CDtmGUIControl Protocol=Profibus", registered.ToString(), StringComparison.OrdinalIgnoreCase)
         Dim unregistered As New IO.StringWriter
         Frame.Frame.Register(False, unregistered)
         Assert.DoesNotContain("CDtmGUIControl", unregistered.ToString())

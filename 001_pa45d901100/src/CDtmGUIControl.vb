@@ -48,7 +48,7 @@ Public Class CDtmGUIControl
     ''' </summary>
     <System.Runtime.InteropServices.ComRegisterFunctionAttribute()> _
         Public Shared Sub RegisterFunction(ByVal t As Type)        ' on registration
-        IKS.DTM.FDT.Runtime.CRTRegisterServices.Register(t, FDT.Common.Data.RTCommProtocolId.Hart)
+        IKS.DTM.FDT.Runtime.CRTRegisterServices.Register(t, FDT.Common.Data.RTCommProtocolId.Profibus)
     End Sub
 
     ''' <summary>
