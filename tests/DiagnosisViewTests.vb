@@ -18,6 +18,7 @@ Public Class DiagnosisViewTests
         Assert.Equal({"Hardware failure electronics", "Measurement failure", "Hardware failure mechanics"}, Column(std, 0).Take(3).ToArray())
         Assert.Equal({"True", "True", "False"}, Column(std, 1).Take(3).ToArray())
         Assert.Equal("Flow over range", Column(ext, 0)(0))
+        AssertLanguageKeepsTheRows(view, std)
 
         Dim cyclic = Find(Of CheckBox)(view, "cbxCyclicUpdate")
         cyclic.Checked = True
@@ -28,6 +29,7 @@ Public Class DiagnosisViewTests
         Edit(device, "DIAGNOSIS", "01000000")
         Idle()
         Assert.Equal("Maintenance required", Column(std, 0)(0))
+        Assert.Equal(2, ReadsFinishingAfterRetick(view))
     End Sub
 
     <Fact>
@@ -50,12 +52,14 @@ Public Class DiagnosisViewTests
 
     <Fact>
     Public Sub V6_DisplayMessages_OneRowPerSetBitInTheirOrder()
-        Connect("ERR=3", "APP=0", "UNC=4", "CHK=0", "INFO=1")
+        Connect("ERR=2", "APP=0", "UNC=4", "CHK=0", "INFO=1")
         Dim view = Open("ViewDisplayMessages", Args("T|DISP_ERRORS", "V|||ERR", "T|DISP_APPLICATION", "V|||APP", "T|DISP_UNCERTAIN", "V|||UNC",
                                                    "T|DISP_CHECKS", "V|||CHK", "T|DISP_INFORMATION", "V|||INFO"), Env())
         Dim grid = Find(Of C1FlexGrid)(view, "FG_Table")
-        Pump(Function() Column(grid, 0)(0) = "F Electronics error")
-        Assert.Equal({"F Electronics error", "F Field coil", "S Flow over range", "I Display", ""}, Column(grid, 0).Take(5).ToArray())
+        Pump(Function() Column(grid, 0)(0) = "F Field coil")
+        Assert.Equal({"F Field coil", "S Flow over range", "I Display", ""}, Column(grid, 0).Take(4).ToArray())
+        AssertLanguageKeepsTheRows(view, grid)
+        Assert.Equal(1, ReadsFinishingAfterRetick(view))
     End Sub
 
     <Fact>
@@ -65,6 +69,7 @@ Public Class DiagnosisViewTests
         Dim std = Find(Of C1FlexGrid)(view, "FG_Std")
         Pump(Function() Column(std, 1)(1) = "True")
         Assert.Equal({"EEPROM", "Watchdog reset", "A/D converter"}, Column(std, 0))
+        AssertLanguageKeepsTheRows(view, std)
         ' The grid shows its caption and one whole flag; Down reaches the others.
         Dim rows = CType(std.Controls(0), DataGridView)
         Assert.Equal(1, rows.DisplayedRowCount(False))
@@ -72,6 +77,7 @@ Public Class DiagnosisViewTests
         Press(std, Keys.Down)
         Assert.Equal(2, rows.CurrentCell.RowIndex)
         Assert.Equal({"Timer", "Stack check"}, Column(Find(Of C1FlexGrid)(view, "FG_Ext"), 0))
+        Assert.Equal(2, ReadsFinishingAfterRetick(view))
     End Sub
 
     Private Shared Function CompleteStatusArgs() As IFunctionArgument()
@@ -90,6 +96,7 @@ Public Class DiagnosisViewTests
             Dim grid = Find(Of C1FlexGrid)(view, "FG_Complete")
             Pump(Function() Column(grid, 1)(1) = "True")
             Assert.Equal({"Flow over range", "Simulation active", "Electronics", "Field coil", "Empty pipe"}, Column(grid, 0))
+            AssertLanguageKeepsTheRows(view, grid)
         Next
     End Sub
 
@@ -99,6 +106,7 @@ Public Class DiagnosisViewTests
         Dim view = Open("ViewCompleteStatus", CompleteStatusArgs(), Env())
         Dim grid = Find(Of C1FlexGrid)(view, "FG_Complete")
         Pump(Function() Column(grid, 0)(0) = "Simulation active")
+        Assert.Equal(1, ReadsFinishingAfterRetick(view))
         Find(Of CheckBox)(view, "cbxCyclicUpdate").Checked = True
         Edit(device, "GROUP1", "01")
         Pump(Function() Column(grid, 0)(0) = "Empty pipe")
@@ -117,6 +125,7 @@ Public Class DiagnosisViewTests
             Assert.Equal("Parameter update", grid(1, 0))
             Assert.Contains("(AI 1)", Find(Of Label)(view, "lblHeader").Text)
         Next
+        Assert.Equal(1, ReadsFinishingAfterRetick(view))
         ' The first read after the check leaves the next one going.
         Find(Of CheckBox)(view, "cbxCyclicUpdate").Checked = True
         Idle()

@@ -33,9 +33,28 @@ Public Class HistoryViewTests
         Dim view = Open("ViewDiagnosisHistory", HistoryArgs(0, "IDENT"), env)
         Dim std = Find(Of C1FlexGrid)(view, "FG_Std")
         Pump(Function() Find(Of Button)(view, "btnUpdate").Enabled)
+        Assert.False(Find(Of Button)(view, "btnResetAllFlags").Enabled)
+        AssertLanguageKeepsTheRows(view, std)
         Click(std, 1, 2)
         Assert.Equal("False", Convert.ToString(std(1, 2)))
         Assert.Contains("Please enter the service password first.", Messages(env))
+    End Sub
+
+    <Fact>
+    Public Sub V7_DiagnosisHistory_UpdateClearsTheResetMarks()
+        Dim device = HistoryDevice()
+        Dim view = Open("ViewDiagnosisHistory", HistoryArgs(1, "IDENT"), Env())
+        Dim std = Find(Of C1FlexGrid)(view, "FG_Std")
+        Dim update = Find(Of Button)(view, "btnUpdate")
+        Pump(Function() update.Enabled)
+        Click(std, 2, 2)
+        Assert.Equal("True", Convert.ToString(std(2, 2)))
+        ' Measurement failure goes out, and row 2 then shows another flag.
+        Edit(device, "HIST_STD", "01000000")
+        update.PerformClick()
+        Pump(Function() update.Enabled)
+        Assert.Equal("Hardware failure mechanics", std(2, 0))
+        Assert.DoesNotContain("True", Column(std, 2))
     End Sub
 
     <Fact>
@@ -54,6 +73,7 @@ Public Class HistoryViewTests
         Dim resetAll = Find(Of Button)(view, "btnResetAllFlags")
         Pump(Function() resetAll.Enabled)
         Assert.Equal("Hardware failure electronics", Column(std, 0)(0))
+        AssertLanguageKeepsTheRows(view, std)
         resetAll.PerformClick()
         Pump(Function() resetAll.Enabled)
         Assert.Equal({"1234", "00000000", "000000000000"}, {DeviceValue(device, "PASSWORD"), DeviceValue(device, "HIST_STD"), DeviceValue(device, "HIST_EXT")})
@@ -74,6 +94,16 @@ Public Class HistoryViewTests
     End Sub
 
     <Fact>
+    Public Sub V8_InternalHistory_CondensedModeTakesTheCondensedTable_ResetAllNeedsAccessLevel1()
+        Connect("PASSWORD=0", "IDENT=1", "COND_STATUS=1", "HIST_STD=02000000", "HIST_EXT=000000000000")
+        Dim view = Open("ViewDiagInternHistory", HistoryArgs(0, "IDENT"), Env())
+        Dim std = Find(Of C1FlexGrid)(view, "FG_Std")
+        Pump(Function() Find(Of Button)(view, "btnUpdate").Enabled AndAlso Column(std, 0)(0) = "Maintenance demanded")
+        Assert.Equal(3, Column(std, 0).Length)
+        Assert.False(Find(Of Button)(view, "btnResetAllFlags").Enabled)
+    End Sub
+
+    <Fact>
     Public Sub V11_CompleteStatusHistory_UpdateAndResetAll()
         Dim device = Connect({"PASSWORD=0"}.Concat(Enumerable.Range(0, 22).Select(Function(g) "HIST" & g & "=" & If(g = 1, "09", "00"))).ToArray())
         Dim view = Open("ViewDiagCompleteStatusHistory",
@@ -82,6 +112,7 @@ Public Class HistoryViewTests
         Dim resetAll = Find(Of Button)(view, "btnResetAllFlags")
         Pump(Function() resetAll.Enabled)
         Assert.Equal({"Empty pipe", "Flow over range"}, Column(grid, 0).Take(2).ToArray())
+        AssertLanguageKeepsTheRows(view, grid)
         resetAll.PerformClick()
         Pump(Function() resetAll.Enabled)
         Assert.Equal("00000000", DeviceValue(device, "HIST1"))
@@ -96,12 +127,13 @@ Public Class HistoryViewTests
 
     <Fact>
     Public Sub V4_OriginalDiagnosis_WritesPasswordThenMasksThenReadsBack()
-        Dim device = Connect("PASSWORD=0", "IDENT=1", "COND_STATUS=0", "ORG_STD=01000000", "ORG_EXT=000000000000", "MASK_STD=FFFFFFFF", "MASK_EXT=FFFFFFFFFFFF")
+        Dim device = Connect("PASSWORD=0", "IDENT=1", "COND_STATUS=0", "ORG_STD=21000000", "ORG_EXT=000000000000", "MASK_STD=FFFFFFFF", "MASK_EXT=FFFFFFFFFFFF")
         Dim view = Open("ViewOriginalDiagnosis", OriginalArgs(1), Env())
         Dim std = Find(Of C1FlexGrid)(view, "FG_Std")
         Dim writeMasks = Find(Of Button)(view, "btnWriteMasks")
         Pump(Function() writeMasks.Enabled)
         Assert.Equal({"Hardware failure electronics", "True", "True"}, {Column(std, 0)(0), Column(std, 1)(0), Column(std, 2)(0)})
+        AssertLanguageKeepsTheRows(view, std)
         ' Clearing the filter of the active flag takes its bit out of the mask.
         Click(std, 1, 2)
         writeMasks.PerformClick()

@@ -28,6 +28,7 @@ Public Class PrivateFunctionTests
         Assert.Equal("0xFF", CallFunction("RawAsHexString", Args("Raw|1", "Text|", "Fallback|x|ff", "Len|4")))
         Assert.Equal("1A2B", CallFunction("RawAsHexString", Args("Raw|0", "Text|0x1A2B", "Fallback|x|ff", "Len|4")))
         Assert.Equal("x", CallFunction("RawAsHexString", Args("Raw|0", "Text|0x1A2", "Fallback|x|ff", "Len|4")))
+        Assert.Equal("x", CallFunction("RawAsHexString", Args("Raw|0", "Text|A", "Fallback|x|ff", "Len|4")))
         Assert.Equal("0xFF", CallFunction("RawAsHexString", Args("Raw|0", "Text|0x1G2B", "Fallback||ff", "Len|4")))
     End Sub
 

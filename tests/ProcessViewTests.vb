@@ -108,6 +108,7 @@ Public Class ProcessViewTests
         Dim bar = Find(Of CJaldetoValueBar)(view, "ValueBar")
         Assert.Equal({0, 50, 12.5}, {bar.ScaleMin, bar.ScaleMax, bar.Value})
 
+        Assert.Equal(2, ReadsFinishingAfterRetick(view))
         Find(Of CheckBox)(view, "cbxCyclicUpdate").Checked = True
         Edit(device, "AI_OUT", "40")
         Pump(Function() value.Proc = "40")

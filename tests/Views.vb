@@ -62,6 +62,30 @@ Public Module Views
         Loop
     End Sub
 
+    ''' <summary>
+    ''' The user ticks Cyclic update, unticks and ticks it again, then unticks it: gives the number
+    ''' of reads that finish after that, the steps of one cycle when no second read was started.
+    ''' </summary>
+    Public Function ReadsFinishingAfterRetick(ByVal a_view As Control) As Integer
+        Dim cyclic = Find(Of CheckBox)(a_view, "cbxCyclicUpdate")
+        Dim finished As Integer = 0
+        Idle()
+        cyclic.Checked = True
+        cyclic.Checked = False
+        cyclic.Checked = True
+        AddHandler CType(a_view, JALDETO.GUI.CJaldetoAuxPrivateGUIComm).CommTransactionsFinished, Sub() finished += 1
+        cyclic.Checked = False
+        Idle()
+        Return finished
+    End Function
+
+    ''' <summary>The frame sets the view's language again: each row keeps its name.</summary>
+    Public Sub AssertLanguageKeepsTheRows(ByVal a_view As Control, ByVal a_grid As C1.Win.C1FlexGrid.C1FlexGrid)
+        Dim names = Column(a_grid, 0)
+        CType(a_view, JALDETO.GUI.CJaldetoAuxPrivateGUIComm).SetLanguage("en")
+        Assert.Equal(names, Column(a_grid, 0))
+    End Sub
+
     Public Function Find(Of T As Control)(ByVal a_view As Control, ByVal a_name As String) As T
         Return CType(a_view.Controls.Find(a_name, True).Single(), T)
     End Function

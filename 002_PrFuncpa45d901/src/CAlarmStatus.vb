@@ -196,8 +196,8 @@ Public Class CAlarmStatus : Inherits JALDETO.GUI.CJaldetoAuxPrivateGUIComm
     Private Sub cbxCyclicUpdate_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbxCyclicUpdate.CheckedChanged
 
         ' Unchecking does nothing here. Polling stops when the next success finds the box
-        ' unchecked.
-        If Me.cbxCyclicUpdate.Checked = True Then OpenConnection(MIDETRA.DTM.PrivateFunctions.TValidateType.CommunicationError) : Me.ReadAlarms()
+        ' unchecked. A read still pending goes on into the polling, so no second one is started.
+        If Me.cbxCyclicUpdate.Checked = True Then OpenConnection(MIDETRA.DTM.PrivateFunctions.TValidateType.CommunicationError) : If Me.m_State = eStates.NoAction Then Me.ReadAlarms()
 
     End Sub
 

@@ -71,9 +71,10 @@ Public Class CDiagCompleteStatus
 
                 Dim i As Integer
                 For i = 0 To m_Diag.Length - 1
-                    ' Translated names are kept so the re-sorted grid reuses them.
+                    ' Translated names are kept so the re-sorted grid reuses them; each one goes
+                    ' to the row that shows its bit.
                     m_Diag(i).BitName = .GetEntry(m_Diag(i).DictionaryID)
-                    FG_Complete.Item(i + 1, 0) = m_Diag(i).BitName
+                    FG_Complete.Item(m_Diag(i).TableRow, 0) = m_Diag(i).BitName
                 Next
             End With
         Catch ex As Exception
@@ -244,7 +245,8 @@ Public Class CDiagCompleteStatus
     Private Sub cbxCyclicUpdate_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbxCyclicUpdate.CheckedChanged
         If cbxCyclicUpdate.Checked Then
             OpenConnection(TValidateType.online)
-            Read_CompleteStatus()
+            ' A read still pending goes on into the cycle, so no second one is started beside it.
+            If m_State = eStates.NoAction Then Read_CompleteStatus()
         End If
         UpdateGUI()
     End Sub

@@ -107,7 +107,7 @@ Public Class CDiagCompleteStatusHistory
 
                 For i As Integer = 0 To m_Diag.Length - 1
                     m_Diag(i).BitName = .GetEntry(m_Diag(i).DictionaryID)
-                    FG_Complete_History.Item(i + 1, 0) = m_Diag(i).BitName
+                    FG_Complete_History.Item(m_Diag(i).TableRow, 0) = m_Diag(i).BitName
                 Next i
 
             End With

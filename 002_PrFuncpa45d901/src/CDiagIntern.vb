@@ -114,11 +114,11 @@ Partial Public Class CDiagIntern
                 FG_Std.Item(0, 0) = .GetEntry("Diag_colName")
                 FG_Std.Item(0, 1) = .GetEntry("Diag_colValue")
 
-                ' Row 0 is the header, so flag i goes to row i + 1. The bit arrays must already be
+                ' Each name goes to the row that shows its flag. The bit arrays must already be
                 ' built.
                 For i As Integer = 0 To m_Diag.Length - 1
                     m_Diag(i).BitName = .GetEntry(m_Diag(i).DictionaryID)
-                    FG_Std.Item(i + 1, 0) = m_Diag(i).BitName
+                    FG_Std.Item(m_Diag(i).TableRow, 0) = m_Diag(i).BitName
                 Next
 
                 Me.lblDiagExt.Text = .GetEntry("Diag_Extension")
@@ -127,7 +127,7 @@ Partial Public Class CDiagIntern
 
                 For i As Integer = 0 To m_DiagExt.Length - 1
                     m_DiagExt(i).BitName = .GetEntry(m_DiagExt(i).DictionaryID)
-                    FG_Ext.Item(i + 1, 0) = m_DiagExt(i).BitName
+                    FG_Ext.Item(m_DiagExt(i).TableRow, 0) = m_DiagExt(i).BitName
                 Next
             End With
         Catch ex As Exception
@@ -212,6 +212,7 @@ Partial Public Class CDiagIntern
         a_FG.Rows.Count = l_count + 1
         'set register content
         For i As Integer = 0 To l_count - 1
+            a_Diag(i).TableRow = i + 1
             a_Diag(i).DictionaryID = l_values(i, 1).Replace("$", "")
             ' For example, table value "3" gives mask 8. The shift count of a Long is taken modulo
             ' 64, so only bit numbers 0 to 63 give distinct masks.
@@ -360,7 +361,8 @@ Partial Public Class CDiagIntern
     Private Sub cbxCyclicUpdate_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbxCyclicUpdate.CheckedChanged
         If Me.cbxCyclicUpdate.Checked Then
             OpenConnection(MIDETRA.DTM.PrivateFunctions.TValidateType.read)
-            ReadInternalDiag()
+            ' A read still pending goes on into the cycle, so no second one is started beside it.
+            If m_State = eStates.NoAction Then ReadInternalDiag()
         End If
         UpdateGUI()
     End Sub

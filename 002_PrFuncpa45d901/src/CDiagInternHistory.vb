@@ -107,11 +107,11 @@ Public Class CDiagInternHistory
                 lblStdDiag.Text = .GetEntry("Diag_Standard")
                 FG_Std.Item(0, 0) = .GetEntry("Diag_colName")
                 FG_Std.Item(0, 1) = .GetEntry("Diag_colValue")
-                ' Needs m_Diag and m_DiagExt filled by InitDiagnosisFlexGrid first. Array index i
-                ' maps to grid row i + 1.
+                ' Needs m_Diag and m_DiagExt filled by InitDiagnosisFlexGrid first. Each name goes
+                ' to the row that shows its bit.
                 For i As Integer = 0 To m_Diag.Length - 1
                     m_Diag(i).BitName = .GetEntry(m_Diag(i).DictionaryID)
-                    FG_Std.Item(i + 1, 0) = m_Diag(i).BitName
+                    FG_Std.Item(m_Diag(i).TableRow, 0) = m_Diag(i).BitName
                 Next
 
                 ' -------------- extended bit field --------------
@@ -120,7 +120,7 @@ Public Class CDiagInternHistory
                 FG_Ext.Item(0, 1) = .GetEntry("Diag_colValue")
                 For i As Integer = 0 To m_DiagExt.Length - 1
                     m_DiagExt(i).BitName = .GetEntry(m_DiagExt(i).DictionaryID)
-                    FG_Ext.Item(i + 1, 0) = m_DiagExt(i).BitName
+                    FG_Ext.Item(m_DiagExt(i).TableRow, 0) = m_DiagExt(i).BitName
                 Next
             End With
         Catch ex As Exception
@@ -177,7 +177,13 @@ Public Class CDiagInternHistory
     End Sub
 
     Private Sub InitStandardDiagnosisFlexGrid(ByVal a_env As MIDETRA.DTM.PrivateFunctions.IAppEnvironment)
-        Call InitDiagnosisFlexGrid(FG_Std, Me.FunctionArguments(C_DiagStdTable).Value, Me.m_Diag, a_env)
+        Dim TableIndex As Integer = C_DiagStdTable
+        ' The condensed table is used only when the ident argument is not 128 and the condensed
+        ' status mode argument is 1.
+        If Me.FunctionArguments(C_IdentNumberActive).IntValue <> 128 And Me.FunctionArguments(C_CondensedStatusMode).IntValue = 1 Then
+            TableIndex = C_DiagStdCondensedTable
+        End If
+        Call InitDiagnosisFlexGrid(FG_Std, Me.FunctionArguments(TableIndex).Value, Me.m_Diag, a_env)
     End Sub
 
     Private Sub InitDiagnosisFlexGrid(ByVal a_fg As C1.Win.C1FlexGrid.C1FlexGrid, ByVal a_TableName As String, ByRef a_Diag() As T_BitInfo, ByVal a_env As MIDETRA.DTM.PrivateFunctions.IAppEnvironment)
@@ -191,6 +197,7 @@ Public Class CDiagInternHistory
         ' Row 0 is the header, so bit i is shown in row i + 1.
         a_fg.Rows.Count = MaxEntries + 1
         For i As Integer = 0 To MaxEntries - 1
+            a_Diag(i).TableRow = i + 1
             ' Every "$" is removed so the ID can be passed to GetEntry in SetLanguage.
             a_Diag(i).DictionaryID = DictList(i, 1).Replace("$", "")
             ' The table value is a bit number, turned into a single-bit mask. Example: "5" gives
@@ -299,7 +306,7 @@ Public Class CDiagInternHistory
         Me.btnUpdate.Enabled = EnaReset And Me.m_State = eStates.NoAction
         ' While a read or write is in progress every button is disabled.
         Me.btnResetMarkedFlags.Enabled = EnaResetMarked And Me.m_State = eStates.NoAction
-        Me.btnResetAllFlags.Enabled = EnaReset And Me.m_State = eStates.NoAction
+        Me.btnResetAllFlags.Enabled = EnaAutoClock And Me.m_State = eStates.NoAction
     End Sub
 #End Region
 

@@ -100,9 +100,8 @@ Public Class CDiagnosis
                 'Diag Info
                 For i = 0 To m_Diag.Length - 1
                     m_Diag(i).BitName = .GetEntry(m_Diag(i).DictionaryID)
-                    ' Rows written here follow table order, not the active-first order; they
-                    ' match the values again only after the next UpdateGUI.
-                    FG_Std.Item(i + 1, 0) = m_Diag(i).BitName
+                    ' Each name goes to the row that shows its flag.
+                    FG_Std.Item(m_Diag(i).TableRow, 0) = m_Diag(i).BitName
                 Next
 
                 lblDiagExt.Text = .GetEntry("Diag_Extension")
@@ -112,7 +111,7 @@ Public Class CDiagnosis
                 'Diag Info
                 For i = 0 To m_DiagExt.Length - 1
                     m_DiagExt(i).BitName = .GetEntry(m_DiagExt(i).DictionaryID)
-                    FG_Ext.Item(i + 1, 0) = m_DiagExt(i).BitName
+                    FG_Ext.Item(m_DiagExt(i).TableRow, 0) = m_DiagExt(i).BitName
                 Next
             End With
 
@@ -218,6 +217,7 @@ Public Class CDiagnosis
         a_fg.Rows.Count = count + 1
 
         For i = 0 To count - 1
+            a_Diag(i).TableRow = i + 1
             'Cut of "$", Bestellbezeichnung 
             a_Diag(i).DictionaryID = diagList(i, 1).Replace("$", "")
             ' Each table entry gives a bit number, which becomes a one-bit mask; bit 3 gives
@@ -385,8 +385,8 @@ Public Class CDiagnosis
         If cbxCyclicUpdate.Checked Then
             OpenConnection(MIDETRA.DTM.PrivateFunctions.TValidateType.tvOnline)
             ' Each start reads the mode again, so the table choice follows the device's
-            ' current mode.
-            ReadCondensedMode()
+            ' current mode. A read still pending goes on into the cycle instead.
+            If m_State = eStates.NoAction Then ReadCondensedMode()
         End If
         UpdateGUI()
     End Sub

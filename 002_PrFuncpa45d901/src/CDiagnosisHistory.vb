@@ -181,21 +181,21 @@ Public Class CDiagnosisHistory
                 Me.btnResetMarkedFlags.Text = .GetEntry("btn_ResetMarkedFlags")
                 Me.btnResetAllFlags.Text = .GetEntry("btn_ResetAllFlags")
                 Me.lblStdDiag.Text = .GetEntry("Diag_Standard")
-                ' Row 0 is the header, so flag i goes to row i + 1.
+                ' Row 0 is the header; each flag's name goes to the row that shows the flag.
                 Me.FG_Std(0, 0) = .GetEntry("Diag_colName")
                 Me.FG_Std(0, 1) = .GetEntry("Diag_colValue")
                 For i As Integer = 0 To m_Diag.Length - 1
                     ' The translated name is cached in BitName, so grid refreshes reuse it without
                     ' another dictionary lookup.
                     m_Diag(i).BitName = .GetEntry(m_Diag(i).DictionaryID)
-                    Me.FG_Std(i + 1, 0) = m_Diag(i).BitName
+                    Me.FG_Std(m_Diag(i).TableRow, 0) = m_Diag(i).BitName
                 Next
                 Me.lblDiagExt.Text = .GetEntry("Diag_Extension")
                 Me.FG_Ext(0, 0) = .GetEntry("Diag_colName")
                 Me.FG_Ext(0, 1) = .GetEntry("Diag_colValue")
                 For i As Integer = 0 To m_DiagExt.Length - 1
                     m_DiagExt(i).BitName = .GetEntry(m_DiagExt(i).DictionaryID)
-                    Me.FG_Ext(i + 1, 0) = m_DiagExt(i).BitName
+                    Me.FG_Ext(m_DiagExt(i).TableRow, 0) = m_DiagExt(i).BitName
                 Next
             End With
         Catch ex As Exception
@@ -309,6 +309,7 @@ Public Class CDiagnosisHistory
         ReDim a_Diag(lenTable - 1)
         a_fg.Rows.Count = lenTable + 1
         For i As Integer = 0 To lenTable - 1
+            a_Diag(i).TableRow = i + 1
             ' The Name column carries dictionary keys with a "$" marker, which is stripped so the
             ' key can be passed to GetEntry.
             a_Diag(i).DictionaryID = tmpValueArray(i, 1).Replace("$", "")
@@ -460,7 +461,7 @@ Public Class CDiagnosisHistory
         ' Reset Marked also needs access level 1 or higher and at least one marked flag in either
         ' grid.
         Me.btnResetMarkedFlags.Enabled = (tmpBtnReset) And (m_State = eStates.NoAction)
-        Me.btnResetAllFlags.Enabled = (tmpBtnUpdate) And (m_State = eStates.NoAction)
+        Me.btnResetAllFlags.Enabled = (bit_updateMarkedEnabled) And (m_State = eStates.NoAction)
     End Sub
 
     ''' <summary>
@@ -687,6 +688,16 @@ Public Class CDiagnosisHistory
                 CloseConnection()
                 m_CommAction = eCommTransAction.NoAction
                 m_State = eStates.NoAction
+                ' The values just read may put the flags in other rows, so the reset marks are
+                ' cleared rather than left on rows that then show other flags.
+                For i As Integer = 1 To FG_Std.Rows.Count - 1
+                    FG_Std(i, 2) = False
+                Next
+                For i As Integer = 1 To FG_Ext.Rows.Count - 1
+                    FG_Ext(i, 2) = False
+                Next
+                m_StdBitForResetExists = False
+                m_ExtBitForResetExists = False
                 SetButtonState(True)
                 UpdateGUI()
 

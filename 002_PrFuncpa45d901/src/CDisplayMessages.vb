@@ -81,19 +81,16 @@ Public Class CDisplayMessages
 
 #Region ":: structure and behaviour"
     Public Overrides Sub SetLanguage(ByVal a_lng As String)
-        Dim l_Index As Integer
         Try
             MyBase.SetLanguage(a_lng)
             With Me.Translator
                 lblHeader.Text = "  " & .GetEntry("DispMess_Header")
                 cbxCyclicUpdate.Text = .GetEntry("cbx_CyclicUpdate")
                 lblMessages.Text = .GetEntry("DispMess_TableHeader")
-                ' Row 0 is the header row, so data rows start at 1.
                 FG_Table.Item(0, 0) = .GetEntry("Diag_colName")
-                For l_Index = 0 To m_DisErrors.Length - 1
-                    FG_Table.Item(l_Index + 1, 0) = .GetEntry(m_DisErrors(l_Index).Name)
-                Next
             End With
+            ' The rows below the header show the set bits' messages, written again in this language.
+            UpdateGUI()
         Catch ex As Exception
             GeneralUse.CUtils.ShowException(System.Reflection.MethodBase.GetCurrentMethod(), ex, Me.AppEnvironment)
         End Try
@@ -291,7 +288,8 @@ Public Class CDisplayMessages
         'read messages
         If cbxCyclicUpdate.Checked Then
             OpenConnection(TValidateType.validate_CYCUPD_C)
-            ReadMessages() 'initial reading
+            ' A read still pending goes on into the cycle, so no second one is started beside it.
+            If m_State = eStates.NoAction Then ReadMessages() 'initial reading
         End If
         UpdateGUI()
     End Sub
@@ -327,7 +325,7 @@ Public Class CDisplayMessages
     End Sub
 
     Private Sub DataToExternalControlUpdated() Handles MyBase.UpdateDataToExternalControlFinished
-        cbxCyclicUpdate.Enabled = Me.FunctionArguments(C_ErrorPrm).CommunicationItem <> ""
+        cbxCyclicUpdate.Enabled = Me.FunctionArguments(C_InformationPrm).CommunicationItem <> ""
         ' When the item is no longer available, the box is also unchecked so that the read chain
         ' stops.
         If Not cbxCyclicUpdate.Enabled Then

@@ -134,10 +134,9 @@ Public Class COriginalDiagnosis
                 FG_Std(0, 1) = .GetEntry("Diag_colValue")
                 FG_Std(0, 2) = .GetEntry("Diag_colFilter")
                 For ii As Integer = 0 To m_Diag.Length - 1
-                    ' Names are written in table order here. Only a later UpdateGUI restores the
-                    ' active-first order, which is why 691 and 692 run in that sequence.
+                    ' Each name goes to the row that shows its flag.
                     m_Diag(ii).BitName = .GetEntry(m_Diag(ii).DictionaryID)
-                    FG_Std(ii + 1, 0) = m_Diag(ii).BitName
+                    FG_Std(m_Diag(ii).TableRow, 0) = m_Diag(ii).BitName
                 Next
 
                 lblDiagExt.Text = .GetEntry("Diag_Extension")
@@ -146,7 +145,7 @@ Public Class COriginalDiagnosis
                 FG_Ext(0, 2) = .GetEntry("Diag_colFilter")
                 For ii As Integer = 0 To m_DiagExt.Length - 1
                     m_DiagExt(ii).BitName = .GetEntry(m_DiagExt(ii).DictionaryID)
-                    FG_Ext(ii + 1, 0) = m_DiagExt(ii).BitName
+                    FG_Ext(m_DiagExt(ii).TableRow, 0) = m_DiagExt(ii).BitName
                 Next
 
             End With
@@ -491,7 +490,7 @@ Public Class COriginalDiagnosis
 
     Private Sub btnWriteMasks_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnWriteMasks.Click
 
-        If OpenConnection(MIDETRA.DTM.PrivateFunctions.TValidateType.ReadOnly) Then
+        If OpenConnection(MIDETRA.DTM.PrivateFunctions.TValidateType.COMMANDMODE) Then
 
             m_State = eStates.WriteData_InProgress
 

@@ -280,7 +280,8 @@ Public Class CProfibusMeasurement
 
         If Me.cbxCyclicUpdate.Checked Then
             Me.OpenConnection(MIDETRA.DTM.PrivateFunctions.TValidateType.ONLINE)    'must be called when the Checkbox is enable - otherwise, it can not be checked by hand.
-            Me.ReadCondensedMode()
+            ' A read still pending goes on into the cycle, so no second one is started beside it.
+            If Me.m_State = eStates.NoAction Then Me.ReadCondensedMode()
         End If
 
         UpdateGUI()

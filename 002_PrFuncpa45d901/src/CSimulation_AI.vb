@@ -444,9 +444,10 @@ Public Class CSimulation_AI
         If Me.IsBlockMode_AUTO Then
 
             ' On invalid input the method returns before SetButtonState(False), so the buttons
-            ' stay usable.
+            ' stay usable, and no read after the write is left pending.
             If Not IsNumeric(Me.txtSimVal.Text) Then
                 FrameMessage(Me.AppEnvironment, "$msg_IncorrectSimValue", "$cpt_InputError", MessageBoxButtons.OK, MessageBoxIcon.Hand, MessageBoxDefaultButton.Button1)
+                Me.m_ReadAfterWrite = False
                 Exit Sub
             End If
             ' Preserve keeps the target mode in args(0).
@@ -463,6 +464,7 @@ Public Class CSimulation_AI
         ElseIf Me.IsBlockMode_MAN Then
             If Not IsNumeric(Me.txtAI_OUT_Val.Text) Then
                 FrameMessage(Me.AppEnvironment, "$msg_IncorrectSimValue", "$cpt_InputError", MessageBoxButtons.OK, MessageBoxIcon.Hand, MessageBoxDefaultButton.Button1)
+                Me.m_ReadAfterWrite = False
                 Exit Sub
             End If
 

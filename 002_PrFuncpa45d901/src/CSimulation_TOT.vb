@@ -281,6 +281,7 @@ Public Class CSimulation_TOT
         If Me.IsBlockMode_MAN Then
             If Not IsNumeric(Me.txtOUT_Val.Text) Then
                 FrameMessage(Me.AppEnvironment, "$msg_IncorrectSimValue", "$cpt_InputError", MessageBoxButtons.OK, MessageBoxIcon.Hand, MessageBoxDefaultButton.Button1)
+                Me.m_ReadAfterWrite = False
                 Exit Sub
             End If
 

@@ -76,7 +76,7 @@ Public Class CFunctionCalls
             ' In the other branch the text must be exactly "0x" plus arg 3 hex digits. For
             ' example, with arg 3 = 4, "0x1A2B" is accepted and returned as "1A2B". Text that
             ' fails the check is replaced by arg 2, or by arg 2's default when arg 2 is empty.
-            If (l_str.Length = l_reqLength) And (l_str.StartsWith("0x")) And CUtils.IsValidHexString(l_str.Remove(0, 2)) Then
+            If (l_str.Length = l_reqLength) AndAlso (l_str.StartsWith("0x")) AndAlso CUtils.IsValidHexString(l_str.Remove(0, 2)) Then
                 l_result = l_str.Remove(0, 2)
             ElseIf a_args(2).Value = "" Then
                 l_defaultused = True

@@ -278,8 +278,8 @@ Namespace GeneralUse
         Friend Shared Function ExtractNearestValueFromTable(ByVal a_Table() As Double, _
                                                             ByVal a_Val As Double) As Double
 
-            ' The table must be sorted ascending and must not be empty.
-            Dim valNear As Double
+            ' The table must be sorted ascending and must not be empty. NaN marks "no entry found".
+            Dim valNear As Double = Double.NaN
 
             If a_Val < a_Table(0) Then
                 valNear = a_Table(0)
@@ -313,9 +313,9 @@ Namespace GeneralUse
                 Next
             End If
 
-            ' A result of 0 is replaced by the last entry. This also covers a value that matched
-            ' no interval, such as NaN or an unsorted table.
-            If valNear = 0 Then
+            ' A value that matched no interval, such as NaN or one in an unsorted table, gets the
+            ' last entry.
+            If Double.IsNaN(valNear) Then
                 valNear = a_Table(a_Table.Length - 1)
             End If
 
