@@ -124,13 +124,10 @@ Public Class CDisplayMessages
         csMyStyle.TextAlign = TextAlignEnum.CenterCenter
         rangeLabel.Style = csMyStyle
 
-        'Do the translation
+        'Do the translation, which also fills the grid
         Me.Translator.AddDictionaryFile("PrFunc_pa45d901")
         Me.Translator.AddDictionaryFile("DTMDataModel")
         SetLanguage(a_env.Language)
-
-        'Update GUI
-        UpdateGUI()
 
         'cyclic info 
         If cbxCyclicUpdate.Enabled = True Then
