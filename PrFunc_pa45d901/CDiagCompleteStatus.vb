@@ -132,7 +132,7 @@ Public Class CDiagCompleteStatus
         Next
     End Sub
 
-    Private Sub UpdateFlextGrid_1(ByVal a_FG As C1FlexGrid, ByVal a_DiagInfo() As T_BitInfo, ByVal a_DiagValue() As String)
+    Private Sub UpdateFlexGrid_1(ByVal a_FG As C1FlexGrid, ByVal a_DiagInfo() As T_BitInfo, ByVal a_DiagValue() As String)
         Dim BitStringPos As Long
         Dim BitValue As Boolean
         Dim AlarmWarningIndex As Integer
@@ -174,7 +174,7 @@ Public Class CDiagCompleteStatus
         Next
     End Sub
 
-    Private Sub UpdateFlextGrid_2(ByVal a_FG As C1FlexGrid, ByVal a_DiagInfo() As T_BitInfo, ByVal a_DiagValue() As String)
+    Private Sub UpdateFlexGrid_2(ByVal a_FG As C1FlexGrid, ByVal a_DiagInfo() As T_BitInfo, ByVal a_DiagValue() As String)
         Dim BitStringPos As Long
         Dim StatusInfo(NO_OF_STATUS_GROUPS - 1) As Long
         For i As Integer = 0 To 21
@@ -194,7 +194,7 @@ Public Class CDiagCompleteStatus
             ' load.
             drs(i) = Me.FunctionArguments(1 + i).Value
         Next
-        UpdateFlextGrid_1(FG_Complete, m_Diag, drs)
+        UpdateFlexGrid_1(FG_Complete, m_Diag, drs)
     End Sub
 
     Private Function OpenConnection(ByVal a_type As TValidateType) As Boolean

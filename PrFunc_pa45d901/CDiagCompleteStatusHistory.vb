@@ -175,7 +175,7 @@ Public Class CDiagCompleteStatusHistory
         ' Row 0 is the caption row, so bit i starts in row i + 1.
         a_fg.Rows.Count = LineCount + 1
         For i As Integer = 0 To LineCount - 1
-            ' Group indexes the 22 group values in UpdateFlextGrid_1, so the table must only use
+            ' Group indexes the 22 group values in UpdateFlexGrid_1, so the table must only use
             ' groups 0 to 21.
             a_Diag(i).Group = CInt(ValueListArray(i, 2))
             a_Diag(i).TableRow = i + 1
@@ -212,7 +212,7 @@ Public Class CDiagCompleteStatusHistory
 
 #Region "Grid update"
 
-    Private Sub UpdateFlextGrid_1(ByVal a_FG As C1.Win.C1FlexGrid.C1FlexGrid, ByVal a_DiagInfo() As T_BitInfo, _
+    Private Sub UpdateFlexGrid_1(ByVal a_FG As C1.Win.C1FlexGrid.C1FlexGrid, ByVal a_DiagInfo() As T_BitInfo, _
                                   ByVal a_DiagValue() As String)
         Dim Value As Long
         Dim BitVal As Boolean
@@ -258,7 +258,7 @@ Public Class CDiagCompleteStatusHistory
     ''' This writes rows in table order and puts the masked Long, such as 8 for bit 3, into column 1
     ''' rather than True or False.
     ''' </summary>
-    Private Sub UpdateFlextGrid_2(ByVal a_FG As C1.Win.C1FlexGrid.C1FlexGrid, ByVal a_DiagInfo() As T_BitInfo, _
+    Private Sub UpdateFlexGrid_2(ByVal a_FG As C1.Win.C1FlexGrid.C1FlexGrid, ByVal a_DiagInfo() As T_BitInfo, _
                                   ByVal a_DiagValue() As String)
         Dim Value As Long
         Dim ValueDiag(NO_OF_STATUS_GROUPS - 1) As Long
@@ -282,7 +282,7 @@ Public Class CDiagCompleteStatusHistory
             DiagnosisString(i) = Me.FunctionArguments(C_DiagStdHistory + i).Value
         Next i
 
-        UpdateFlextGrid_1(Me.FG_Complete_History, m_Diag, DiagnosisString)
+        UpdateFlexGrid_1(Me.FG_Complete_History, m_Diag, DiagnosisString)
     End Sub
 
     Private Function ExtractMaskFromFlexGrid(ByVal a_fg As C1.Win.C1FlexGrid.C1FlexGrid, _

@@ -227,7 +227,7 @@ Partial Public Class CDiagIntern
     ''' <param name="a_DiagInfo">DiagBit info passed from diagnosis initialization</param>
     ''' <param name="a_DiagValue">Diag value read from the device</param>
     ''' <remarks></remarks>
-    Private Sub UpdateFlextGrid_1(ByVal a_FG As C1.Win.C1FlexGrid.C1FlexGrid, _
+    Private Sub UpdateFlexGrid_1(ByVal a_FG As C1.Win.C1FlexGrid.C1FlexGrid, _
         ByVal a_DiagInfo() As T_BitInfo, ByVal a_DiagValue As String)
         Dim l_BitPos As Long
         Dim l_DiagActive As Boolean
@@ -277,7 +277,7 @@ Partial Public Class CDiagIntern
     ''' <param name="a_DiagInfo">DiagBit info passed from diagnosis initialization</param>
     ''' <param name="a_DiagValue">Diag value read from the device</param>
     ''' <remarks></remarks>
-    Private Sub UpdateFlextGrid_2(ByVal a_FG As C1.Win.C1FlexGrid.C1FlexGrid, _
+    Private Sub UpdateFlexGrid_2(ByVal a_FG As C1.Win.C1FlexGrid.C1FlexGrid, _
             ByVal a_DiagInfo() As T_BitInfo, ByVal a_DiagValue As String)
         Dim l_BitPos As Long
         Dim l_DiagActive As Long
@@ -300,8 +300,8 @@ Partial Public Class CDiagIntern
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub UpdateGUI()
-        UpdateFlextGrid_1(FG_Std, m_Diag, Me.FunctionArguments(C_DiagStd).Value)
-        UpdateFlextGrid_1(FG_Ext, m_DiagExt, Me.FunctionArguments(C_DiagExt).Value)
+        UpdateFlexGrid_1(FG_Std, m_Diag, Me.FunctionArguments(C_DiagStd).Value)
+        UpdateFlexGrid_1(FG_Ext, m_DiagExt, Me.FunctionArguments(C_DiagExt).Value)
     End Sub
 
     Private Function OpenConnection(ByVal a_type As MIDETRA.DTM.PrivateFunctions.TValidateType) As Boolean

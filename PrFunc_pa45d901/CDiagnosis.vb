@@ -228,7 +228,7 @@ Public Class CDiagnosis
 
     End Sub
 
-    Private Sub UpdateFlextGrid_1(ByVal a_FG As C1.Win.C1FlexGrid.C1FlexGrid, _
+    Private Sub UpdateFlexGrid_1(ByVal a_FG As C1.Win.C1FlexGrid.C1FlexGrid, _
                                    ByVal a_DiagInfo() As T_BitInfo, _
                                    ByVal a_DiagValue As String, _
                                    ByVal a_DiagMaskValue As String)
@@ -284,7 +284,7 @@ Public Class CDiagnosis
 
     End Sub
 
-    Private Sub UpdateFlextGrid_2(ByVal a_FG As C1.Win.C1FlexGrid.C1FlexGrid, _
+    Private Sub UpdateFlexGrid_2(ByVal a_FG As C1.Win.C1FlexGrid.C1FlexGrid, _
                                   ByVal a_DiagInfo() As T_BitInfo, _
                                   ByVal a_DiagValue As String, _
                                   ByVal a_DiagMaskValue As String)
@@ -309,10 +309,10 @@ Public Class CDiagnosis
 
     Private Sub UpdateGUI()
         'Standard Status Mode
-        UpdateFlextGrid_1(FG_Std, m_Diag, FunctionArguments(C_DiagStd).Value, FunctionArguments(C_DiagStdMask).Value)
+        UpdateFlexGrid_1(FG_Std, m_Diag, FunctionArguments(C_DiagStd).Value, FunctionArguments(C_DiagStdMask).Value)
 
         'Extended Status Mode
-        UpdateFlextGrid_1(FG_Ext, m_DiagExt, FunctionArguments(C_DiagExt).Value, FunctionArguments(C_DiagExtMask).Value)
+        UpdateFlexGrid_1(FG_Ext, m_DiagExt, FunctionArguments(C_DiagExt).Value, FunctionArguments(C_DiagExtMask).Value)
 
     End Sub
 

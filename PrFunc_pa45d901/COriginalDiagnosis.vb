@@ -251,7 +251,7 @@ Public Class COriginalDiagnosis
 #End Region
 #Region " UpdateGUI "
 
-    Private Sub UpdateFlextGrid_1(ByVal a_FG As C1.Win.C1FlexGrid.C1FlexGrid, ByRef a_DiagInfo() As T_BitInfo, ByVal a_DiagValue As String, ByVal a_DiagMaskValue As String)
+    Private Sub UpdateFlexGrid_1(ByVal a_FG As C1.Win.C1FlexGrid.C1FlexGrid, ByRef a_DiagInfo() As T_BitInfo, ByVal a_DiagValue As String, ByVal a_DiagMaskValue As String)
         Dim boolDiagMsg As Boolean
         Dim Rowindex As Integer
         Dim DiagValue As Long
@@ -300,7 +300,7 @@ Public Class COriginalDiagnosis
 
     End Sub
 
-    Private Sub UpdateFlextGrid_2(ByVal a_FG As C1.Win.C1FlexGrid.C1FlexGrid, ByRef a_DiagInfo() As T_BitInfo, ByVal a_DiagValue As String, ByVal a_DiagMaskValue As String)
+    Private Sub UpdateFlexGrid_2(ByVal a_FG As C1.Win.C1FlexGrid.C1FlexGrid, ByRef a_DiagInfo() As T_BitInfo, ByVal a_DiagValue As String, ByVal a_DiagMaskValue As String)
         Dim DiagValue As Long
         Dim DiagMaskValue As Long
 
@@ -319,8 +319,8 @@ Public Class COriginalDiagnosis
     End Sub
 
     Private Sub UpdateGUI()
-        UpdateFlextGrid_1(Me.FG_Std, m_Diag, Me.FunctionArguments(C_DiagStdOrg).Value, Me.FunctionArguments(C_DiagStdMaskM).Value)
-        UpdateFlextGrid_1(Me.FG_Ext, m_DiagExt, Me.FunctionArguments(C_DiagExtOrg).Value, Me.FunctionArguments(C_DiagExtMaskM).Value)
+        UpdateFlexGrid_1(Me.FG_Std, m_Diag, Me.FunctionArguments(C_DiagStdOrg).Value, Me.FunctionArguments(C_DiagStdMaskM).Value)
+        UpdateFlexGrid_1(Me.FG_Ext, m_DiagExt, Me.FunctionArguments(C_DiagExtOrg).Value, Me.FunctionArguments(C_DiagExtMaskM).Value)
     End Sub
 
 #End Region
@@ -336,7 +336,7 @@ Public Class COriginalDiagnosis
         ret = CUtils.GetLongFromHex("FFFFFFFFFFFF".Substring(0, a_Len), False)
 
         For ii As Integer = 0 To a_Diag.Length - 1
-            ' TableRow must be the row that UpdateFlextGrid_1 last put this bit in, or the wrong
+            ' TableRow must be the row that UpdateFlexGrid_1 last put this bit in, or the wrong
             ' row's filter is read.
             If CBool(a_fg(a_Diag(ii).TableRow, 2)) = False Then
                 ret = ret And Not a_Diag(ii).BitStringPos

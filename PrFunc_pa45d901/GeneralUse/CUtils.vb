@@ -404,13 +404,13 @@ Namespace GeneralUse
         End Function
 
         ''' <summary>
-        ''' With a_MSB_Filst False the input is taken as low byte first and reversed before
+        ''' With a_MSB_First False the input is taken as low byte first and reversed before
         ''' conversion, so "3412" is read as "1234".
         ''' </summary>
-        Friend Shared Function GetLongFromHex(ByVal a_Hex As String, ByVal a_MSB_Filst As Boolean) As Long
+        Friend Shared Function GetLongFromHex(ByVal a_Hex As String, ByVal a_MSB_First As Boolean) As Long
             Dim Val As Long
 
-            If a_MSB_Filst = False Then
+            If a_MSB_First = False Then
                 a_Hex = RotateHexString(a_Hex)
             End If
 
@@ -421,7 +421,7 @@ Namespace GeneralUse
             Return Val
         End Function
 
-        Friend Shared Function GetHexFromLong(ByVal a_Long As Long, ByVal a_StrLen As Integer, ByVal a_MSB_Filst As Boolean) As String
+        Friend Shared Function GetHexFromLong(ByVal a_Long As Long, ByVal a_StrLen As Integer, ByVal a_MSB_First As Boolean) As String
             Dim H As New CHexString()
 
             H.ConvertFromNumber(a_Long, 0)
@@ -438,7 +438,7 @@ Namespace GeneralUse
                 ret = Zeros & ret
             End If
 
-            If a_MSB_Filst = False Then
+            If a_MSB_First = False Then
                 ret = RotateHexString(ret)
             End If
 
