@@ -121,7 +121,7 @@ Public Class CDiagCompleteStatus
         Dim cnt As Integer = valueList.Length \ 3
         ReDim a_Diag(cnt - 1)
         ' Row 0 is the header, so bit i is shown at row i + 1.
-        CType(a_fg.Rows, RowCollection).Count = cnt + 1
+        a_fg.Rows.Count = cnt + 1
         For i As Integer = 0 To cnt - 1
             a_Diag(i).Group = CType(valueList(i, 2), Integer)
             a_Diag(i).TableRow = i + 1

@@ -182,7 +182,7 @@ Public Class CDiagCompleteStatusHistory
             a_Diag(i).DictionaryID = ValueListArray(i, 1).Replace("$", "")
             ' The table's Value column is a bit index, turned here into a one-bit mask. For
             ' example, Value 5 gives 1 << 5 = 32 (hex 20), tested against the Long of group Group.
-            a_Diag(i).BitStringPos = CLng(1) << CInt(ValueListArray(i, 0))
+            a_Diag(i).BitStringPos = 1L << CInt(ValueListArray(i, 0))
         Next
     End Sub
 

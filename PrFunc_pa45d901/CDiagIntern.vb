@@ -250,7 +250,7 @@ Partial Public Class CDiagIntern
             If l_DiagActive Then
                 a_DiagInfo(i).TableRow = l_row
                 a_FG(l_row, 0) = a_DiagInfo(i).BitName
-                a_FG(l_row, 1) = CBool(l_DiagActive)
+                a_FG(l_row, 1) = l_DiagActive
                 l_row += 1
             End If
         Next
@@ -263,7 +263,7 @@ Partial Public Class CDiagIntern
             If Not l_DiagActive Then
                 a_DiagInfo(i).TableRow = l_row
                 a_FG(l_row, 0) = a_DiagInfo(i).BitName
-                a_FG(l_row, 1) = CBool(l_DiagActive)
+                a_FG(l_row, 1) = l_DiagActive
                 l_row += 1
             End If
 

@@ -379,7 +379,7 @@ Public Class CDiagnosisHistory
         Dim tmpBit As Long
         tmpLong = CUtils.GetLongFromHex(a_DiagValue, False)
         For i As Integer = 0 To a_DiagInfo.Length - 1
-            a_DiagInfo(i).TableRow = CInt(i + 1)
+            a_DiagInfo(i).TableRow = i + 1
             tmpBit = a_DiagInfo(i).BitStringPos
             a_FG(i + 1, 0) = a_DiagInfo(i).BitName
             a_FG(i + 1, 1) = tmpLong And tmpBit
@@ -594,7 +594,7 @@ Public Class CDiagnosisHistory
         tmpSender = CType(sender, Global.C1.Win.C1FlexGrid.C1FlexGrid)
         With tmpSender
             If .Width > 100 Then
-                .Cols(0).Width = CInt(.Width - 100)
+                .Cols(0).Width = .Width - 100
             End If
         End With
     End Sub

@@ -170,7 +170,7 @@ Public Class COriginalDiagnosis
 
         ' Both buttons start disabled either way. When the item is empty, l_update is False. When
         ' it is set, a_ena is False.
-        SetButtonState(CStr(a_args(C_IdentNumberActive).CommunicationItem) = "")
+        SetButtonState(a_args(C_IdentNumberActive).CommunicationItem = "")
 
         InitStandardDiagnosisFlexGrid(a_env)
         InitDiagnosisFlexGrid(FG_Ext, (a_args(C_DiagExtTable).Value), m_DiagExt, a_env)
@@ -201,7 +201,7 @@ Public Class COriginalDiagnosis
         ' dictionaries added above must already be loaded for the entries to resolve.
         SetLanguage(a_env.Language)
 
-        If CStr(a_args(C_IdentNumberActive).CommunicationItem) <> "" Then
+        If a_args(C_IdentNumberActive).CommunicationItem <> "" Then
             btnUpdate_Click(btnUpdate, EventArgs.Empty)
         Else
             m_State = eStates.NoAction
@@ -353,7 +353,7 @@ Public Class COriginalDiagnosis
         If a_ena Then
 
 
-            l_update = CStr(Me.FunctionArguments(C_IdentNumberActive).CommunicationItem) <> ""
+            l_update = Me.FunctionArguments(C_IdentNumberActive).CommunicationItem <> ""
 
             ' Writing requires access level 1 or higher and a condensed mode read at least once in
             ' this session.

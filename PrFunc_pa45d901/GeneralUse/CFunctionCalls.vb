@@ -64,10 +64,8 @@ Public Class CFunctionCalls
         Dim l_str As String = a_args(1).Value
         Dim l_reqLength As Integer = "0x".Length + a_args(3).IntValue
         Dim l_result As String
-        Dim l_defaultused As Boolean = False
         If a_args(0).IntValue Then
             If l_str = "" Then
-                l_defaultused = True
                 l_result = "0x" & a_args(2).DefaultValue.ToUpper
             Else
                 l_result = "0x" & l_str.ToUpper
@@ -79,7 +77,6 @@ Public Class CFunctionCalls
             If (l_str.Length = l_reqLength) AndAlso (l_str.StartsWith("0x")) AndAlso CUtils.IsValidHexString(l_str.Remove(0, 2)) Then
                 l_result = l_str.Remove(0, 2)
             ElseIf a_args(2).Value = "" Then
-                l_defaultused = True
                 l_result = "0x" & a_args(2).DefaultValue.ToUpper
             Else
                 l_result = a_args(2).Value
@@ -157,7 +154,7 @@ Public Class CFunctionCalls
 
             ' The four hex digits are split into main and sub parts. Only the main part loses a
             ' leading zero, so "0302" becomes "3.02" and "1005" becomes "10.05".
-            lc_strTmp = CUtils.GetHexFromLong(CLng(a_args(1).IntValue), 4, True)
+            lc_strTmp = CUtils.GetHexFromLong(a_args(1).IntValue, 4, True)
             lc_strMain = lc_strTmp.Substring(0, 2)
             lc_strSub = lc_strTmp.Substring(2, 2)
             If lc_strMain.StartsWith("0") Then lc_strMain = lc_strMain.Remove(0, 1)
@@ -705,9 +702,6 @@ ErrorHandle:
 
     Public Shared Function ConvertJaldetoVersion(ByVal a_args() As IFunctionArgument, ByVal a_env As IAppEnvironment) As String
         Dim lc_str As String
-        Dim lc_major As Byte
-        Dim lc_minor As Byte
-        Dim lc_subminor As Byte
         Dim lc_tmp As Byte
         Dim lc_result As String
         lc_str = a_args(2).Value
@@ -818,88 +812,71 @@ end_label:
     ''' between calls.
     ''' </summary>
     Public Shared Function DoSimulation_AI(ByVal a_args() As IFunctionArgument, ByVal a_env As IAppEnvironment) As IExternGUIControl
-        Dim lc_simulation As CSimulation_AI = New CSimulation_AI(a_args, a_env)
-        Return lc_simulation
+        Return New CSimulation_AI(a_args, a_env)
     End Function
 
     Public Shared Function DoSimulation_TOT(ByVal a_args() As IFunctionArgument, ByVal a_env As IAppEnvironment) As IExternGUIControl
-        Dim lc_simulation As CSimulation_TOT = New CSimulation_TOT(a_args, a_env)
-        Return lc_simulation
+        Return New CSimulation_TOT(a_args, a_env)
     End Function
 
     Public Shared Function ViewDiagnosis(ByVal a_args() As IFunctionArgument, ByVal a_env As IAppEnvironment) As IExternGUIControl
-        Dim lcDiagnosis As CDiagnosis = New CDiagnosis(a_args, a_env)
-        Return lcDiagnosis
+        Return New CDiagnosis(a_args, a_env)
     End Function
 
     Public Shared Function ViewOriginalDiagnosis(ByVal a_args() As IFunctionArgument, ByVal a_env As IAppEnvironment) As IExternGUIControl
-        Dim lcDiagnosis As COriginalDiagnosis = New COriginalDiagnosis(a_args, a_env)
-        Return lcDiagnosis
+        Return New COriginalDiagnosis(a_args, a_env)
     End Function
 
     Public Shared Function ViewMeasurement(ByVal a_args() As IFunctionArgument, ByVal a_env As IAppEnvironment) As IExternGUIControl
-        Dim lcMeasurement As CProfibusMeasurement = New CProfibusMeasurement(a_args, a_env)
-        Return lcMeasurement
+        Return New CProfibusMeasurement(a_args, a_env)
     End Function
 
     Public Shared Function ViewDisplayMessages(ByVal a_args() As IFunctionArgument, ByVal a_env As IAppEnvironment) As IExternGUIControl
-        Dim lc_DispMessages As CDisplayMessages = New CDisplayMessages(a_args, a_env)
-        Return lc_DispMessages
+        Return New CDisplayMessages(a_args, a_env)
     End Function
 
     Public Shared Function ViewDiagnosisHistory(ByVal a_args() As IFunctionArgument, ByVal a_env As IAppEnvironment) As IExternGUIControl
-        Dim l_DiagHist As CDiagnosisHistory = New CDiagnosisHistory(a_args, a_env)
-        Return l_DiagHist
+        Return New CDiagnosisHistory(a_args, a_env)
     End Function
 
     Public Shared Function ViewDiagInternHistory(ByVal a_args() As IFunctionArgument, ByVal a_env As IAppEnvironment) As IExternGUIControl
-        Dim l_DiagIntHist As CDiagInternHistory = New CDiagInternHistory(a_args, a_env)
-        Return l_DiagIntHist
+        Return New CDiagInternHistory(a_args, a_env)
     End Function
 
     Public Shared Function ViewGDC_LongStatus(ByVal a_args() As IFunctionArgument, ByVal a_env As IAppEnvironment) As IExternGUIControl
-        Dim l_DiagLongGDC As CDiagCompleteStatus = New CDiagCompleteStatus(a_args, a_env)
-        Return l_DiagLongGDC
+        Return New CDiagCompleteStatus(a_args, a_env)
     End Function
 
     Public Shared Function ViewCompleteStatus(ByVal a_args() As IFunctionArgument, ByVal a_env As IAppEnvironment) As IExternGUIControl
-        Dim l_DiagCompleteStatus As CDiagCompleteStatus = New CDiagCompleteStatus(a_args, a_env)
-        Return l_DiagCompleteStatus
+        Return New CDiagCompleteStatus(a_args, a_env)
     End Function
 
     Public Shared Function ViewDiagCompleteStatusHistory(ByVal a_args() As IFunctionArgument, ByVal a_env As IAppEnvironment) As IExternGUIControl
-        Dim l_DiagCompleteStatusHist As CDiagCompleteStatusHistory = New CDiagCompleteStatusHistory(a_args, a_env)
-        Return l_DiagCompleteStatusHist
+        Return New CDiagCompleteStatusHistory(a_args, a_env)
     End Function
 
     Public Shared Function ViewInternalDiagnosis(ByVal a_args() As IFunctionArgument, ByVal a_env As IAppEnvironment) As IExternGUIControl
-        Dim l_DiagIntern As CDiagIntern = New CDiagIntern(a_args, a_env)
-        Return l_DiagIntern
+        Return New CDiagIntern(a_args, a_env)
     End Function
 
     Public Shared Function ViewIdentAndMaintenance(ByVal a_args() As IFunctionArgument, ByVal a_env As IAppEnvironment) As IExternGUIControl
-        Dim lc_identMaint As CIdentAndMaintenance = New CIdentAndMaintenance(a_args, a_env)
-        Return lc_identMaint
+        Return New CIdentAndMaintenance(a_args, a_env)
     End Function
 
     Public Shared Function ParameterProtection(ByVal a_args() As IFunctionArgument, ByVal a_env As IAppEnvironment) As IExternGUIControl
-        Dim lcParamProt As CParameterProtection = New CParameterProtection(a_args, a_env)
-        Return lcParamProt
+        Return New CParameterProtection(a_args, a_env)
     End Function
 
     Public Shared Function ViewAlarms(ByVal a_args() As IFunctionArgument, ByVal a_env As IAppEnvironment) As IExternGUIControl
-        Dim lcAlarms As CAlarmStatus = New CAlarmStatus(a_args, a_env)
-        Return lcAlarms
+        Return New CAlarmStatus(a_args, a_env)
     End Function
 
     Public Shared Function ViewAlarmStatus(ByVal a_args() As IFunctionArgument, ByVal a_env As IAppEnvironment) As IExternGUIControl
-        Dim lcAlarmStatus As CAlarmStatus = New CAlarmStatus(a_args, a_env)
-        Return lcAlarmStatus
+        Return New CAlarmStatus(a_args, a_env)
     End Function
 
     Public Shared Function ViewBMCP(ByVal a_args() As IFunctionArgument, ByVal a_env As IAppEnvironment) As IExternGUIControl
-        Dim lcShowBMCP As CShowBMCP = New CShowBMCP(a_args, a_env)
-        Return lcShowBMCP
+        Return New CShowBMCP(a_args, a_env)
     End Function
 
     Public Shared Function BitListCorrection(ByVal a_args() As IFunctionArgument, ByVal a_env As IAppEnvironment) As Boolean

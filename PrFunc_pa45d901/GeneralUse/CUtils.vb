@@ -102,9 +102,7 @@ Namespace GeneralUse
                 Return Nothing
             End If
 
-            Dim dataTable As CTurboDataTable = ds.getTable(a_TableName)
-
-            Return dataTable
+            Return ds.getTable(a_TableName)
         End Function
 
         ''' <summary>
@@ -287,13 +285,8 @@ Namespace GeneralUse
                 valNear = a_Table(a_Table.Length - 1)
             Else
                 Dim i As Integer
-                Dim tmpValSmaller As Double
-                Dim tmpValLarger As Double
 
                 For i = 0 To a_Table.Length - 2
-                    tmpValSmaller = a_Table(i)
-                    tmpValLarger = a_Table(i + 1)
-
                     If a_Val >= a_Table(i) And a_Val <= a_Table(i + 1) Then
                         Dim differenceSmaller As Double
                         Dim differenceLarger As Double
