@@ -180,7 +180,7 @@ Public Class CDiagInternHistory
         Dim TableIndex As Integer = C_DiagStdTable
         ' The condensed table is used only when the ident argument is not 128 and the condensed
         ' status mode argument is 1.
-        If Me.FunctionArguments(C_IdentNumberActive).IntValue <> 128 And Me.FunctionArguments(C_CondensedStatusMode).IntValue = 1 Then
+        If Me.FunctionArguments(C_IdentNumberActive).IntValue <> CLibTypes.e_IdentNumSelector.IFC090_Mode And Me.FunctionArguments(C_CondensedStatusMode).IntValue = 1 Then
             TableIndex = C_DiagStdCondensedTable
         End If
         Call InitDiagnosisFlexGrid(FG_Std, Me.FunctionArguments(TableIndex).Value, Me.m_Diag, a_env)

@@ -174,7 +174,7 @@ Public Class CDiagnosis
         '---------------------------------------------------------
 
         'Standard Status Mode
-        If FunctionArguments(C_IdentNumberActive).IntValue <> 128 And _
+        If FunctionArguments(C_IdentNumberActive).IntValue <> CLibTypes.e_IdentNumSelector.IFC090_Mode And _
            FunctionArguments(C_CondensedStatusMode).IntValue = 1 Then
             'Condensed Std Diagnosis flag
             diagFlagTable = C_DiagStdCondensedTable

@@ -275,7 +275,7 @@ Public Class CDiagnosisHistory
 
         ' The condensed table is used only when the ident argument is not 128 and the condensed
         ' status mode argument is 1. Any other combination uses the standard table.
-        If Me.FunctionArguments(C_IdentNumberActive).IntValue <> 128 And _
+        If Me.FunctionArguments(C_IdentNumberActive).IntValue <> CLibTypes.e_IdentNumSelector.IFC090_Mode And _
             Me.FunctionArguments(C_CondensedStatusMode).IntValue = 1 Then
             ltmpFunctionArgIndexTable = C_DiagStdCondensedTable
         Else

@@ -218,7 +218,7 @@ Public Class COriginalDiagnosis
         ' The condensed table is used only when the ident number is not 128 and the condensed mode
         ' is 1. This runs again after the condensed mode is read, so the grid is rebuilt from the
         ' device's actual mode.
-        If Me.FunctionArguments(C_IdentNumberActive).IntValue = 128 Or Me.FunctionArguments(C_CondensedStatusMode).IntValue <> 1 Then
+        If Me.FunctionArguments(C_IdentNumberActive).IntValue = CLibTypes.e_IdentNumSelector.IFC090_Mode Or Me.FunctionArguments(C_CondensedStatusMode).IntValue <> 1 Then
             tableIndex = C_DiagStdTable
         Else
             tableIndex = C_DiagStdCondensedTable

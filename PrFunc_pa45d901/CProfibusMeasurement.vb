@@ -162,7 +162,7 @@ Public Class CProfibusMeasurement
     Private Function GetQualityTableName() As String
         ' The condensed quality table is used only when the ident number is not 128 and condensed
         ' status mode is 1; every other combination falls back to the normal quality table.
-        If Me.FunctionArguments(C_IdentNumberActive).IntValue <> 128 And _
+        If Me.FunctionArguments(C_IdentNumberActive).IntValue <> CLibTypes.e_IdentNumSelector.IFC090_Mode And _
             Me.FunctionArguments(C_CondensedStatusMode).IntValue = 1 Then
             GetQualityTableName = Me.FunctionArguments(C_QualityCondensedTableName).Value
         Else

@@ -298,7 +298,7 @@ Public Class CSimulation_AI
 
         ' The condensed quality table is used only when IdentNumberActive is not 128 and
         ' CondensedStatusMode is 1. In every other case the full table is used.
-        If ((Me.FunctionArguments(SimData.IdentNumberActive).IntValue <> 128) And (Me.FunctionArguments(SimData.CondensedStatusMode).IntValue = 1)) Then
+        If ((Me.FunctionArguments(SimData.IdentNumberActive).IntValue <> CLibTypes.e_IdentNumSelector.IFC090_Mode) And (Me.FunctionArguments(SimData.CondensedStatusMode).IntValue = 1)) Then
             QualityTable = Me.FunctionArguments(SimData.QualityCondensedTable).Value
         Else
             QualityTable = Me.FunctionArguments(SimData.QualityTable).Value

@@ -200,7 +200,7 @@ Public Class CSimulation_TOT
 
         ' As on the AI page: the condensed table only when IdentNumberActive is not 128 and
         ' CondensedStatusMode is 1.
-        If ((Me.FunctionArguments(SimData.IdentNumberActive).IntValue <> 128) And (Me.FunctionArguments(SimData.CondensedStatusMode).IntValue = 1)) Then
+        If ((Me.FunctionArguments(SimData.IdentNumberActive).IntValue <> CLibTypes.e_IdentNumSelector.IFC090_Mode) And (Me.FunctionArguments(SimData.CondensedStatusMode).IntValue = 1)) Then
             QualityTable = Me.FunctionArguments(SimData.QualityCondensedTable).Value
         Else
             QualityTable = Me.FunctionArguments(SimData.QualityTable).Value

@@ -340,9 +340,9 @@ Public Class CFunctionCalls
                         lc_args(lc_args.Length - 2) = a_args(lc_n + 6)
                         lc_args(lc_args.Length - 1) = a_args(lc_n + 5)
                     End If
-                    lc_n += 17
+                    lc_n += CLibTypes.AI_INFO_Length
                 Else
-                    lc_n += 14
+                    lc_n += CLibTypes.TOT_INFO_Length
                 End If
             Loop
 
@@ -504,11 +504,11 @@ Public Class CFunctionCalls
 
         If a_args.Length > 1 Then
             Select Case a_args(1).IntValue 'Jaldeto version
-                Case 1, 2, 3, 4, 6
+                Case CLibTypes.VER_ID.IFC100_STD, CLibTypes.VER_ID.IFC100_STD_IFC090_Mode, CLibTypes.VER_ID.IFC100_SK2, CLibTypes.VER_ID.IFC100_SK2_IFC090_Mode, CLibTypes.VER_ID.IFC100_MBP_ProfileSpec
                     l_readValid = (a_args(0).Value = "IFC100 (MBP)")
                     ' The jump skips the version-free check that follows.
                     GoTo ErrorHandle
-                Case 0, 5
+                Case CLibTypes.VER_ID.IFC100_RS_485, CLibTypes.VER_ID.IFC100_RS_485_ProfileSpec
                     l_readValid = (a_args(0).Value = "IFC100 (RS-485)")
                     GoTo ErrorHandle
                 Case Else
@@ -546,11 +546,11 @@ ErrorHandle:
 
         leIdentNumSel = CType(a_args(0).IntValue, CLibTypes.e_IdentNumSelector)
         Select Case a_args(1).IntValue		  '	jaldetoVersion
-            Case 0, 1, 3
+            Case CLibTypes.VER_ID.IFC100_RS_485, CLibTypes.VER_ID.IFC100_STD, CLibTypes.VER_ID.IFC100_SK2
                 lc_showConfirmation = (leIdentNumSel <> CLibTypes.e_IdentNumSelector.Auto_Mode) And (leIdentNumSel <> CLibTypes.e_IdentNumSelector.ManufacturerSpecific)
-            Case 2, 4
+            Case CLibTypes.VER_ID.IFC100_STD_IFC090_Mode, CLibTypes.VER_ID.IFC100_SK2_IFC090_Mode
                 lc_showConfirmation = (leIdentNumSel <> CLibTypes.e_IdentNumSelector.Auto_Mode) And (leIdentNumSel <> CLibTypes.e_IdentNumSelector.IFC090_Mode)
-            Case 5, 6
+            Case CLibTypes.VER_ID.IFC100_RS_485_ProfileSpec, CLibTypes.VER_ID.IFC100_MBP_ProfileSpec
                 lc_showConfirmation = (leIdentNumSel <> CLibTypes.e_IdentNumSelector.Auto_Mode) And (leIdentNumSel <> CLibTypes.e_IdentNumSelector.ProfileSpecific)
         End Select
 
@@ -563,7 +563,7 @@ ErrorHandle:
         If leIdentNumSel <> CLibTypes.e_IdentNumSelector.Auto_Mode Then
             a_args(2).IntValue = CInt(leIdentNumSel)
         End If
-        If a_args(2).IntValue = 128 Then
+        If a_args(2).IntValue = CLibTypes.e_IdentNumSelector.IFC090_Mode Then
             a_args(3).TreeItemFlags = a_args(3).TreeItemFlags Or TTreeItemFlags.TriggerGroupUpdate
             If a_args(4).IntValue Then
                 lc_message &= vbNewLine & CUtils.TranslateText(a_env, "$msg_StatusModeToClassic")
@@ -787,7 +787,7 @@ end_label:
         ' This check applies only in mode 128. Once three or more of args 2 to 6 are non-zero, a
         ' slot whose flag is arg varCode+1 can be edited only if it is already active. For
         ' example, varCode 1 checks arg 2.
-        If a_args(0).IntValue = 128 Then
+        If a_args(0).IntValue = CLibTypes.e_IdentNumSelector.IFC090_Mode Then
             For lc_idxCmp = 0 To 4
                 If a_args(lc_idxCmp + 2).IntValue Then
                     lc_cycSlted += 1
